@@ -1,0 +1,74 @@
+Option Strict On
+Option Explicit On
+Imports System.Threading
+
+Namespace Threading
+Friend Class Delegator
+
+    Public Delegate Sub SubDelegate(ByVal T As Object)
+    Private Delegate Function TimeoutDelegate(ByVal Struct As TimeoutStructure) As Object
+    Private TimeoutID As Integer
+    Private AbortTimeoutID As Integer
+    Private ThreadList As Collections.Specialized.ListDictionary
+    Private KeyN As Char
+    Private Structure TimeoutStructure
+        Dim DelegateTimeout As TimeoutDelegate
+        Dim DelegateMethod As SubDelegate
+        Dim Delay As Integer
+        Dim Param As Object
+        Dim InvokeTarget As System.Windows.Forms.Control
+        Dim hasAborted As Boolean
+        Dim TimeoutID As Long
+    End Structure
+    Public Sub New()
+        TimeoutID = 0
+        AbortTimeoutID = 0
+        ThreadList = New Collections.Specialized.ListDictionary
+        KeyN = "A"c
+    End Sub
+
+    Private Function RunTimeout(ByVal Struct As TimeoutStructure) As TimeoutStructure
+        System.Threading.Thread.Sleep(Struct.Delay)
+        Return Struct
+    End Function
+    Public Sub stopTimeouts()
+        ThreadList.Clear()
+    End Sub
+    Public Function setTimeout(ByVal DelegateMethod As SubDelegate, ByVal Param As Object, ByVal Delay As Integer, Optional ByVal InvokeTarget As System.Windows.Forms.Control = Nothing) As Boolean
+        Try
+            Dim DTimeout As New TimeoutDelegate(AddressOf RunTimeout)
+            Dim Struct As New TimeoutStructure
+            TimeoutID += 1
+            With Struct
+                .DelegateTimeout = DTimeout
+                .TimeoutID = TimeoutID
+                .DelegateMethod = DelegateMethod
+                .Delay = Delay
+                .Param = Param
+                .InvokeTarget = InvokeTarget
+            End With
+            ThreadList.Add(KeyN & TimeoutID, Struct)
+            DTimeout.BeginInvoke(Struct, AddressOf CallbackTimeout, DTimeout)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+    Private Sub CallbackTimeout(ByVal result As IAsyncResult)
+        Dim DTimeout As TimeoutDelegate = CType(result.AsyncState, TimeoutDelegate)
+        Dim Struct As TimeoutStructure = CType(DTimeout.EndInvoke(result), TimeoutStructure)
+        If Not ThreadList.Contains(KeyN & Struct.TimeoutID) Then Exit Sub
+        ThreadList.Remove(KeyN & Struct.TimeoutID)
+        Try
+            If IsNothing(Struct.InvokeTarget) Then
+                Struct.DelegateMethod.Invoke(Struct.Param)
+            Else
+                Struct.InvokeTarget.Invoke(Struct.DelegateMethod, Struct.Param)
+            End If
+        Catch ex As Exception
+        End Try
+    End Sub
+
+
+End Class
+End Namespace

@@ -1,0 +1,320 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class CollectionsView
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Control Designer
+    Private components As System.ComponentModel.IContainer
+
+    ' NOTE: The following procedure is required by the Component Designer
+    ' It can be modified using the Component Designer.  Do not modify it
+    ' using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Page2 = New System.Windows.Forms.Panel
+        Me.LocTx = New System.Windows.Forms.Label
+        Me.BottomTx = New System.Windows.Forms.Label
+        Me.ItemsScanned = New System.Windows.Forms.ListBox
+        Me.ScanTx = New POD6.TextBox
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.Page1 = New System.Windows.Forms.Panel
+        Me.BrowseCmd = New POD6.GDIButton
+        Me.LocationTx = New POD6.TextBox
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.ReTakeCmdSeperator = New System.Windows.Forms.Panel
+        Me.Panel3 = New System.Windows.Forms.Panel
+        Me.Panel4 = New System.Windows.Forms.Panel
+        Me.TitleTx = New System.Windows.Forms.Label
+        Me.Panel6 = New System.Windows.Forms.Panel
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.Footer = New System.Windows.Forms.Panel
+        Me.CancelCmd = New POD6.GDIButton
+        Me.DoneCmd = New POD6.GDIButton
+        Me.Panel5 = New System.Windows.Forms.Panel
+        Me.Panel12 = New System.Windows.Forms.Panel
+        Me.Page0 = New System.Windows.Forms.Panel
+        Me.MenuView1 = New POD6.MenuView
+        Me.Page2.SuspendLayout()
+        Me.Page1.SuspendLayout()
+        Me.Panel4.SuspendLayout()
+        Me.Footer.SuspendLayout()
+        Me.Page0.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Page2
+        '
+        Me.Page2.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(233, Byte), Integer))
+        Me.Page2.Controls.Add(Me.LocTx)
+        Me.Page2.Controls.Add(Me.BottomTx)
+        Me.Page2.Controls.Add(Me.ItemsScanned)
+        Me.Page2.Controls.Add(Me.ScanTx)
+        Me.Page2.Controls.Add(Me.Label2)
+        Me.Page2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Page2.Location = New System.Drawing.Point(0, 404)
+        Me.Page2.Name = "Page2"
+        Me.Page2.Size = New System.Drawing.Size(238, 216)
+        Me.Page2.Visible = False
+        '
+        'LocTx
+        '
+        Me.LocTx.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LocTx.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.LocTx.ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.LocTx.Location = New System.Drawing.Point(8, 8)
+        Me.LocTx.Name = "LocTx"
+        Me.LocTx.Size = New System.Drawing.Size(225, 19)
+        Me.LocTx.Text = "Location:"
+        '
+        'BottomTx
+        '
+        Me.BottomTx.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.BottomTx.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.BottomTx.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.BottomTx.Location = New System.Drawing.Point(0, 193)
+        Me.BottomTx.Name = "BottomTx"
+        Me.BottomTx.Size = New System.Drawing.Size(238, 23)
+        Me.BottomTx.Text = "0 Items Scanned"
+        Me.BottomTx.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'ItemsScanned
+        '
+        Me.ItemsScanned.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.ItemsScanned.Location = New System.Drawing.Point(7, 87)
+        Me.ItemsScanned.Name = "ItemsScanned"
+        Me.ItemsScanned.Size = New System.Drawing.Size(224, 100)
+        Me.ItemsScanned.TabIndex = 10
+        '
+        'ScanTx
+        '
+        Me.ScanTx.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ScanTx.Location = New System.Drawing.Point(7, 54)
+        Me.ScanTx.Name = "ScanTx"
+        Me.ScanTx.Size = New System.Drawing.Size(225, 28)
+        Me.ScanTx.TabIndex = 8
+        '
+        'Label2
+        '
+        Me.Label2.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label2.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.Label2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.Label2.Location = New System.Drawing.Point(8, 33)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(225, 19)
+        Me.Label2.Text = "Scan / Enter Package Barcode:"
+        '
+        'Page1
+        '
+        Me.Page1.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(233, Byte), Integer))
+        Me.Page1.Controls.Add(Me.BrowseCmd)
+        Me.Page1.Controls.Add(Me.LocationTx)
+        Me.Page1.Controls.Add(Me.Label1)
+        Me.Page1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Page1.Location = New System.Drawing.Point(0, 245)
+        Me.Page1.Name = "Page1"
+        Me.Page1.Size = New System.Drawing.Size(238, 159)
+        Me.Page1.Visible = False
+        '
+        'BrowseCmd
+        '
+        Me.BrowseCmd.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BrowseCmd.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(233, Byte), Integer))
+        Me.BrowseCmd.Location = New System.Drawing.Point(146, 73)
+        Me.BrowseCmd.Name = "BrowseCmd"
+        Me.BrowseCmd.Size = New System.Drawing.Size(86, 36)
+        Me.BrowseCmd.TabIndex = 10
+        Me.BrowseCmd.Text = "Browse"
+        '
+        'LocationTx
+        '
+        Me.LocationTx.ActivationByButton = False
+        Me.LocationTx.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.LocationTx.Location = New System.Drawing.Point(7, 39)
+        Me.LocationTx.Name = "LocationTx"
+        Me.LocationTx.Size = New System.Drawing.Size(225, 28)
+        Me.LocationTx.TabIndex = 8
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.Label1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
+        Me.Label1.Location = New System.Drawing.Point(6, 16)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(225, 19)
+        Me.Label1.Text = "Scan / Enter Location Barcode:"
+        '
+        'ReTakeCmdSeperator
+        '
+        Me.ReTakeCmdSeperator.Dock = System.Windows.Forms.DockStyle.Right
+        Me.ReTakeCmdSeperator.Location = New System.Drawing.Point(118, 4)
+        Me.ReTakeCmdSeperator.Name = "ReTakeCmdSeperator"
+        Me.ReTakeCmdSeperator.Size = New System.Drawing.Size(4, 31)
+        Me.ReTakeCmdSeperator.Visible = False
+        '
+        'Panel3
+        '
+        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel3.Location = New System.Drawing.Point(4, 35)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(230, 4)
+        '
+        'Panel4
+        '
+        Me.Panel4.Controls.Add(Me.TitleTx)
+        Me.Panel4.Controls.Add(Me.Panel6)
+        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel4.Location = New System.Drawing.Point(0, 0)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(238, 39)
+        '
+        'TitleTx
+        '
+        Me.TitleTx.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.TitleTx.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.TitleTx.Location = New System.Drawing.Point(8, 11)
+        Me.TitleTx.Name = "TitleTx"
+        Me.TitleTx.Size = New System.Drawing.Size(223, 19)
+        Me.TitleTx.Text = "Collections"
+        Me.TitleTx.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'Panel6
+        '
+        Me.Panel6.BackColor = System.Drawing.Color.Silver
+        Me.Panel6.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel6.Location = New System.Drawing.Point(0, 37)
+        Me.Panel6.Name = "Panel6"
+        Me.Panel6.Size = New System.Drawing.Size(238, 2)
+        '
+        'Panel2
+        '
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(238, 4)
+        '
+        'Footer
+        '
+        Me.Footer.Controls.Add(Me.CancelCmd)
+        Me.Footer.Controls.Add(Me.ReTakeCmdSeperator)
+        Me.Footer.Controls.Add(Me.DoneCmd)
+        Me.Footer.Controls.Add(Me.Panel3)
+        Me.Footer.Controls.Add(Me.Panel5)
+        Me.Footer.Controls.Add(Me.Panel12)
+        Me.Footer.Controls.Add(Me.Panel2)
+        Me.Footer.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Footer.Location = New System.Drawing.Point(0, 701)
+        Me.Footer.Name = "Footer"
+        Me.Footer.Size = New System.Drawing.Size(238, 39)
+        '
+        'CancelCmd
+        '
+        Me.CancelCmd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CancelCmd.Location = New System.Drawing.Point(4, 4)
+        Me.CancelCmd.Name = "CancelCmd"
+        Me.CancelCmd.Size = New System.Drawing.Size(114, 31)
+        Me.CancelCmd.TabIndex = 0
+        Me.CancelCmd.Text = "Cancel"
+        '
+        'DoneCmd
+        '
+        Me.DoneCmd.Dock = System.Windows.Forms.DockStyle.Right
+        Me.DoneCmd.Enabled = False
+        Me.DoneCmd.Location = New System.Drawing.Point(122, 4)
+        Me.DoneCmd.Name = "DoneCmd"
+        Me.DoneCmd.Size = New System.Drawing.Size(112, 31)
+        Me.DoneCmd.TabIndex = 4
+        Me.DoneCmd.Text = "Next"
+        Me.DoneCmd.Visible = False
+        '
+        'Panel5
+        '
+        Me.Panel5.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Panel5.Location = New System.Drawing.Point(234, 4)
+        Me.Panel5.Name = "Panel5"
+        Me.Panel5.Size = New System.Drawing.Size(4, 35)
+        '
+        'Panel12
+        '
+        Me.Panel12.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Panel12.Location = New System.Drawing.Point(0, 4)
+        Me.Panel12.Name = "Panel12"
+        Me.Panel12.Size = New System.Drawing.Size(4, 35)
+        '
+        'Page0
+        '
+        Me.Page0.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(220, Byte), Integer), CType(CType(233, Byte), Integer))
+        Me.Page0.Controls.Add(Me.MenuView1)
+        Me.Page0.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Page0.Location = New System.Drawing.Point(0, 39)
+        Me.Page0.Name = "Page0"
+        Me.Page0.Size = New System.Drawing.Size(238, 206)
+        '
+        'MenuView1
+        '
+        Me.MenuView1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.MenuView1.Location = New System.Drawing.Point(0, 0)
+        Me.MenuView1.Name = "MenuView1"
+        Me.MenuView1.Size = New System.Drawing.Size(238, 206)
+        Me.MenuView1.TabIndex = 0
+        '
+        'CollectionsView
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.Controls.Add(Me.Footer)
+        Me.Controls.Add(Me.Page2)
+        Me.Controls.Add(Me.Page1)
+        Me.Controls.Add(Me.Page0)
+        Me.Controls.Add(Me.Panel4)
+        Me.Name = "CollectionsView"
+        Me.Size = New System.Drawing.Size(238, 740)
+        Me.Page2.ResumeLayout(False)
+        Me.Page1.ResumeLayout(False)
+        Me.Panel4.ResumeLayout(False)
+        Me.Footer.ResumeLayout(False)
+        Me.Page0.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Page2 As System.Windows.Forms.Panel
+    Friend WithEvents LocTx As System.Windows.Forms.Label
+    Friend WithEvents BottomTx As System.Windows.Forms.Label
+    Friend WithEvents ItemsScanned As System.Windows.Forms.ListBox
+    Friend WithEvents ScanTx As POD6.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Page1 As System.Windows.Forms.Panel
+    Friend WithEvents BrowseCmd As POD6.GDIButton
+    Friend WithEvents LocationTx As POD6.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents CancelCmd As POD6.GDIButton
+    Friend WithEvents DoneCmd As POD6.GDIButton
+    Friend WithEvents ReTakeCmdSeperator As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents TitleTx As System.Windows.Forms.Label
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Footer As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel12 As System.Windows.Forms.Panel
+    Friend WithEvents Page0 As System.Windows.Forms.Panel
+    Friend WithEvents MenuView1 As POD6.MenuView
+
+End Class

@@ -1,0 +1,183 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class DamagesView
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Panel4 = New System.Windows.Forms.Panel
+        Me.TitleTx = New System.Windows.Forms.Label
+        Me.Panel6 = New System.Windows.Forms.Panel
+        Me.Footer = New System.Windows.Forms.Panel
+        Me.CancelCmd = New POD6.GDIButton
+        Me.ReTakeCmdSeperator = New System.Windows.Forms.Panel
+        Me.DoneCmd = New POD6.GDIButton
+        Me.Panel3 = New System.Windows.Forms.Panel
+        Me.Panel5 = New System.Windows.Forms.Panel
+        Me.Panel12 = New System.Windows.Forms.Panel
+        Me.Panel2 = New System.Windows.Forms.Panel
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.ScanTx = New POD6.TextBox
+        Me.Panel4.SuspendLayout()
+        Me.Footer.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Panel4
+        '
+        Me.Panel4.Controls.Add(Me.TitleTx)
+        Me.Panel4.Controls.Add(Me.Panel6)
+        Me.Panel4.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel4.Location = New System.Drawing.Point(0, 0)
+        Me.Panel4.Name = "Panel4"
+        Me.Panel4.Size = New System.Drawing.Size(239, 39)
+        '
+        'TitleTx
+        '
+        Me.TitleTx.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+                    Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.TitleTx.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.TitleTx.Location = New System.Drawing.Point(8, 11)
+        Me.TitleTx.Name = "TitleTx"
+        Me.TitleTx.Size = New System.Drawing.Size(224, 19)
+        Me.TitleTx.Text = "Damages"
+        Me.TitleTx.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'Panel6
+        '
+        Me.Panel6.BackColor = System.Drawing.Color.Silver
+        Me.Panel6.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel6.Location = New System.Drawing.Point(0, 37)
+        Me.Panel6.Name = "Panel6"
+        Me.Panel6.Size = New System.Drawing.Size(239, 2)
+        '
+        'Footer
+        '
+        Me.Footer.Controls.Add(Me.CancelCmd)
+        Me.Footer.Controls.Add(Me.ReTakeCmdSeperator)
+        Me.Footer.Controls.Add(Me.DoneCmd)
+        Me.Footer.Controls.Add(Me.Panel3)
+        Me.Footer.Controls.Add(Me.Panel5)
+        Me.Footer.Controls.Add(Me.Panel12)
+        Me.Footer.Controls.Add(Me.Panel2)
+        Me.Footer.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Footer.Location = New System.Drawing.Point(0, 261)
+        Me.Footer.Name = "Footer"
+        Me.Footer.Size = New System.Drawing.Size(239, 39)
+        '
+        'CancelCmd
+        '
+        Me.CancelCmd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.CancelCmd.Location = New System.Drawing.Point(4, 4)
+        Me.CancelCmd.Name = "CancelCmd"
+        Me.CancelCmd.Size = New System.Drawing.Size(115, 31)
+        Me.CancelCmd.TabIndex = 0
+        Me.CancelCmd.Text = "Cancel"
+        '
+        'ReTakeCmdSeperator
+        '
+        Me.ReTakeCmdSeperator.Dock = System.Windows.Forms.DockStyle.Right
+        Me.ReTakeCmdSeperator.Location = New System.Drawing.Point(119, 4)
+        Me.ReTakeCmdSeperator.Name = "ReTakeCmdSeperator"
+        Me.ReTakeCmdSeperator.Size = New System.Drawing.Size(4, 31)
+        '
+        'DoneCmd
+        '
+        Me.DoneCmd.Dock = System.Windows.Forms.DockStyle.Right
+        Me.DoneCmd.Enabled = False
+        Me.DoneCmd.Location = New System.Drawing.Point(123, 4)
+        Me.DoneCmd.Name = "DoneCmd"
+        Me.DoneCmd.Size = New System.Drawing.Size(112, 31)
+        Me.DoneCmd.TabIndex = 4
+        Me.DoneCmd.Text = "Next"
+        '
+        'Panel3
+        '
+        Me.Panel3.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.Panel3.Location = New System.Drawing.Point(4, 35)
+        Me.Panel3.Name = "Panel3"
+        Me.Panel3.Size = New System.Drawing.Size(231, 4)
+        '
+        'Panel5
+        '
+        Me.Panel5.Dock = System.Windows.Forms.DockStyle.Right
+        Me.Panel5.Location = New System.Drawing.Point(235, 4)
+        Me.Panel5.Name = "Panel5"
+        Me.Panel5.Size = New System.Drawing.Size(4, 35)
+        '
+        'Panel12
+        '
+        Me.Panel12.Dock = System.Windows.Forms.DockStyle.Left
+        Me.Panel12.Location = New System.Drawing.Point(0, 4)
+        Me.Panel12.Name = "Panel12"
+        Me.Panel12.Size = New System.Drawing.Size(4, 35)
+        '
+        'Panel2
+        '
+        Me.Panel2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.Panel2.Location = New System.Drawing.Point(0, 0)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(239, 4)
+        '
+        'Label1
+        '
+        Me.Label1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Label1.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Bold)
+        Me.Label1.Location = New System.Drawing.Point(8, 59)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(224, 19)
+        Me.Label1.Text = "Scan / Enter Package Barcode:"
+        '
+        'ScanTx
+        '
+        Me.ScanTx.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
+                    Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.ScanTx.Location = New System.Drawing.Point(8, 82)
+        Me.ScanTx.Name = "ScanTx"
+        Me.ScanTx.Size = New System.Drawing.Size(224, 28)
+        Me.ScanTx.TabIndex = 4
+        '
+        'DamagesView
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
+        Me.Controls.Add(Me.ScanTx)
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Footer)
+        Me.Controls.Add(Me.Panel4)
+        Me.Name = "DamagesView"
+        Me.Size = New System.Drawing.Size(239, 300)
+        Me.Panel4.ResumeLayout(False)
+        Me.Footer.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents TitleTx As System.Windows.Forms.Label
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents Footer As System.Windows.Forms.Panel
+    Friend WithEvents CancelCmd As POD6.GDIButton
+    Friend WithEvents ReTakeCmdSeperator As System.Windows.Forms.Panel
+    Friend WithEvents DoneCmd As POD6.GDIButton
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents Panel12 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents ScanTx As POD6.TextBox
+End Class
