@@ -458,6 +458,19 @@ PhotoDone:
 
     End Sub
 
+    Private Sub Base_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Annotation ink on the reviewed photo; SaveAnnotation writes it out once drawn.
+        If _CamMode = True OrElse Not isDwn OrElse IsNothing(CurrentDisplayedImage) Then Exit Sub
+        If isFirstPoint Then LastCord = e.Location
+        isFirstPoint = False
+        Dim G As Graphics = Graphics.FromImage(CurrentDisplayedImage)
+        G.DrawLine(CurrentPen, LastCord, e.Location)
+        G.Dispose()
+        LastCord = e.Location
+        hasAnnotation = True
+        PB.Invalidate()
+    End Sub
+
     Private Sub Base_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseUp
         If _CamMode = True Then Exit Sub
         isDwn = False

@@ -47,7 +47,15 @@ Partial Public Class CanvasSlider
     End Sub
 
 
+    Private Sub me_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseDown
+        ' A press is where a tap or drag starts: MouseMove and MouseUp measure from here.
+        StartPoint = New Point(e.X, e.Y)
+        StartY = CurrentY
+    End Sub
+
     Private Sub me_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseMove
+        ' A touch screen reports moves only while pressed; a mouse reports them while hovering too.
+        If e.Button = MouseButtons.None Then Exit Sub
 
         Dim NewY As Integer
         ' Both branches give StartY plus the finger's vertical travel.

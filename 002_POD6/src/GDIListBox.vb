@@ -211,6 +211,8 @@ Public Class GDIListBox
     End Sub
 
     Private Sub ItemGrid_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+        ' A touch screen reports moves only while pressed; a mouse reports them while hovering too.
+        If e.Button = MouseButtons.None Then Exit Sub
         OffsetY = 0 - StartY + e.Y
         Draw()
     End Sub

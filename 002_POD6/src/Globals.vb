@@ -204,7 +204,7 @@ End Class
         ''' <summary>
         ''' Dim inside a Structure declares a public field.
         ''' </summary>
-        Dim k As String
+        Dim Reason As String
     End Structure
 
 End Class
@@ -253,9 +253,10 @@ Public Class Paths
     Public Shared ReadOnly Property ExecutablePath() As String
         Get
             ' CodeBase is a URI, so the first "file:\" left on the directory name is stripped
-            ' to get a device path ending in a separator.
+            ' to get a device path ending in a separator. Under Mono it comes as "file:/dir".
             Dim Path As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName.CodeBase) & "\"
             Path = Replace(Path, "file:\", "", 1, 1)
+            Path = Replace(Path, "file:/", "/", 1, 1)
             Return Path
         End Get
     End Property

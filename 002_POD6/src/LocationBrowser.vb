@@ -385,7 +385,7 @@ Public Class LocationBrowser
         ' Tag always begins with the integer LocationID, so this parse relies on the tag format
         ' above.
         Dim locID As Int32 = Int32.Parse(LastSelectedTag.Split("|"c)(0))
-        For Each LOC In Globals.Config.Locations
+        For Each LOC As service.Location In Globals.Config.Locations
             If LOC.LocationID = locID Then
                 ' Shows the full path of the chosen location. Done later copies this text into the
                 ' caller's Label.

@@ -10,17 +10,17 @@ Public Class MainFrm
         ' In this copy the downloaded archive is extracted over the main install, the main
         ' executable is started, and this process is killed. The form never loads, so Load and
         ' auto sync never run here.
-        If LCase(ExecutablePath) = "\program files\podupdates\" Then 'do the update thingo
+        If LCase(Paths.ExecutablePath) = "\program files\podupdates\" Then 'do the update thingo
             Try
                 Dim Success As Boolean = False
                 Try
-                    Dim Archive As New FileArchive(UpdateZifPath)
+                    Dim Archive As New FileArchive(Paths.UpdateZifPath)
                     Archive.Extract("\program files\pod6\")
                     Success = True
                 Catch ex As Exception
                     MsgBox("Error Extracting Update", MsgBoxStyle.Exclamation)
                 End Try
-                MsgBox("Software Updated " & Version, MsgBoxStyle.Information)
+                MsgBox("Software Updated " & Globals.Version, MsgBoxStyle.Information)
             Catch ex As Exception
                 MsgBox("Software Update Failed: " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
             End Try
@@ -30,8 +30,8 @@ Public Class MainFrm
             Try
                 ' Any normal launch removes the leftover update folder. A failure is ignored, so a
                 ' locked folder never stops startup.
-                If IO.Directory.Exists(UpdateZifDir) Then
-                    IO.Directory.Delete(UpdateZifDir, True)
+                If IO.Directory.Exists(Paths.UpdateZifDir) Then
+                    IO.Directory.Delete(Paths.UpdateZifDir, True)
                 End If
             Catch ex As Exception
             End Try
@@ -47,7 +47,7 @@ Public Class MainFrm
             ' The pending count is the number of files in Transactions plus the number in
             ' Paths.Attachments. A folder that cannot be read adds zero. For example, 3
             ' transactions and 2 attachments show "Pending: 5" and turn the status bar red.
-            Attachments = IO.Directory.GetFiles(Transactions)
+            Attachments = IO.Directory.GetFiles(Paths.Transactions)
             TotalIncoming = Attachments.Length
         Catch ex As Exception
         End Try
@@ -190,7 +190,7 @@ Public Class MainFrm
                 Sync.Init(True)
             Case "About"
                 Dim Sb As New Text.StringBuilder
-                Sb.AppendLine("Software Version:" & vbCrLf & Version & vbCrLf)
+                Sb.AppendLine("Software Version:" & vbCrLf & Globals.Version & vbCrLf)
                 Sb.AppendLine("Customer:" & vbCrLf & CustomerID & vbCrLf)
                 Dim Name As String = System.Net.Dns.GetHostName()
                 Sb.AppendLine("Device Name:" & vbCrLf & Name & vbCrLf)

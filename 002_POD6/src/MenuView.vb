@@ -171,7 +171,6 @@ Public Class MenuView
             Dim y As Integer
             y = Me.Padding
             beta = Me.Padding
-            Dim Hdc As IntPtr = Gfx.GetHdc
             Gfx.Clear(Me.Slider.BackColor)
             For i As Integer = 0 To Me.Items.MenuItems.Count - 1
                 ' ----------------------------------------------------------------------------------------------
@@ -204,7 +203,6 @@ Public Class MenuView
                 ' Store the copy back, or the region and Dest just set are lost.
                 Me.Items.MenuItems(i) = V6_Item
             Next
-            Gfx.ReleaseHdc(Hdc)
             Gfx.Dispose()
             Me.Slider.SetContent(CanvasImg)
         Catch ex As Exception

@@ -102,4 +102,11 @@ Public Module MsgBoxControllerExtender
         Return result
     End Function
 
+    ''' <summary>
+    ''' Calls in the form of VB's own MsgBox (prompt, style, title) are handed on to it.
+    ''' </summary>
+    Public Function MsgBox(ByVal Prompt As String, ByVal Buttons As MsgBoxStyle, Optional ByVal Title As Object = Nothing) As MsgBoxResult
+        Return Interaction.MsgBox(Prompt, Buttons, Title)
+    End Function
+
 End Module

@@ -223,6 +223,17 @@ Public Class SignatureController
         End If
         isDwn = True
     End Sub
+    Private Sub Base_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Ink follows the pen while it is down, one line from the last point to this one.
+        If Not isDwn OrElse IsNothing(CurrentDisplayedImage) Then Exit Sub
+        If isFirstPoint Then LastCord = e.Location
+        isFirstPoint = False
+        Dim G As Graphics = System.Drawing.Graphics.FromImage(CurrentDisplayedImage)
+        G.DrawLine(CurrentPen, LastCord, e.Location)
+        G.Dispose()
+        LastCord = e.Location
+        PB.Invalidate()
+    End Sub
     Private Sub Base_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseUp
         isDwn = False
         isFirstPoint = True

@@ -145,6 +145,33 @@ Public Class SplatController
 
         Me.PB.Image = Me.CurrentDisplayImage
     End Sub
+    Private Sub Base_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        isDwn = True
+        MouseDownCord = e.Location
+        If Not Me.isNoteMode Then Exit Sub
+        ' A press on a marker picks that note; anywhere else marks the place of a new one.
+        Me.TargetedIndex = -1
+        For i As Integer = 0 To Me.NoteLocationsCached.Count - 1
+            If Me.NoteLocationsCached(i).Contains(e.Location) Then Me.TargetedIndex = i
+        Next
+        If Me.TargetedIndex = -1 Then
+            Me.LastNoteLocation = New Rectangle(e.X - MarkerSize \ 2, e.Y - MarkerSize \ 2, MarkerSize, MarkerSize)
+            Me.DrawNotesMarker(Me.CurrentDisplayImage, Me.LastNoteLocation, Me.CurrentPen.Color, False, True)
+            Me.PB.Invalidate()
+        End If
+    End Sub
+    Private Sub Base_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Free drawing, when allowed, inks the image while the pen is down.
+        If Me.isNoteMode OrElse Not isDwn OrElse IsNothing(Me.CurrentDisplayImage) Then Exit Sub
+        If isFirstPoint Then LastCord = MouseDownCord
+        isFirstPoint = False
+        Dim g As Graphics = Graphics.FromImage(Me.CurrentDisplayImage)
+        g.DrawLine(Me.CurrentPen, LastCord, e.Location)
+        g.Dispose()
+        LastCord = e.Location
+        hasAnnotation = True
+        Me.PB.Invalidate()
+    End Sub
     Private Sub Base_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseUp
 
         isDwn = False

@@ -260,7 +260,7 @@ Public Class TransfersView
     End Sub
 
     Private Sub BrowseCmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BrowseCmd.Click
-        Dim filtercodes As Collections.Generic.List(Of String) = New Collections.Generic.List(Of String)
+        Dim filtercodes As System.Collections.Generic.List(Of String) = New System.Collections.Generic.List(Of String)
         filtercodes.Add("M")
         filtercodes.Add("U")
         LocationBrowser.ShowDialog(LocationTx, LocTx, filtercodes, AddressOf LocationCallBack, True, False)

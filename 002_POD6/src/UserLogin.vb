@@ -4,7 +4,7 @@ Public Class UserLogin
     Public Sub Init()
         SelUserCmd_Click(Nothing, Nothing)
         UsernameTx.Text = String.Empty
-        versionTx.Text = Version
+        versionTx.Text = Globals.Version
         Show()
         Application.DoEvents()
     End Sub

@@ -12,7 +12,7 @@ Public Class TaskMenu
     Private HasInit As Boolean
     Public Components As New List(Of Graphic)
     Private Battery As Battery
-    Private Clock As Clock
+    Private Clock As Components.Clock
     Private Signal As Signal
     Private Internet As Internet
 
@@ -24,7 +24,7 @@ Public Class TaskMenu
         Owner = sOwner
         Battery = New Battery(Owner)
         Signal = New Signal(Owner)
-        Clock = New Clock(Owner)
+        Clock = New Components.Clock(Owner)
         Internet = New Internet(Owner)
 
         ' The order added here is the order Draw paints them in.

@@ -12,6 +12,8 @@ Namespace Drawing.IImaging
 
         Public Shared Function GetImaging() As Object
             If factory Is Nothing Then
+                ' Mono has no COM: creating the class there aborts the runtime instead of throwing.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then Throw New PlatformNotSupportedException("COM imaging")
                 Dim ClassId As New Guid("327ABDA8-072B-11D3-9D7B-0000F81EF32E")
                 factory = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(ClassId)), IImagingFactory)
             End If

@@ -141,8 +141,8 @@ Namespace PDA.Drawing
             End If
 
             Try
-                Dim dImg As IImaging.IImage = Nothing
-                Dim Imaging As IImaging.IImagingFactory = IImaging.ImagingFactory.GetImaging
+                Dim dImg As IImage = Nothing
+                Dim Imaging As IImagingFactory = IImaging.ImagingFactory.GetImaging
 
                 Dim imgData() As Byte = New Byte(Stream.Length) {}
 
@@ -152,7 +152,7 @@ Namespace PDA.Drawing
                 ' With BufferDisposalFlagNone the imaging object does not take over imgData.
                 Imaging.CreateImageFromBuffer( _
                     imgData, CUInt(imgData.Length), _
-                    IImaging.BufferDisposalFlag.BufferDisposalFlagNone, dImg)
+                    BufferDisposalFlag.BufferDisposalFlagNone, dImg)
 
 
                 HdcCache.Add(ResourceName, dImg)
@@ -187,7 +187,7 @@ GDIMETHOD:
         Public Sub DrawPNG(ByVal ResourceName As String, ByVal Dest As Rectangle)
             On Error GoTo NOPE
             If Not GDICompatability Then
-                Dim Bitmap As IImaging.IImage = HdcCache(ResourceName)
+                Dim Bitmap As IImage = HdcCache(ResourceName)
                 Dim Hdc As IntPtr = Gfx.GetHdc()
 
                 On Error Resume Next
@@ -245,7 +245,7 @@ NOPE:
         Public Shared Sub DrawPNG(ByVal FileName As String, ByVal Hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal W As Integer, ByVal H As Integer, ByVal ClearColor As Color)
             Try
 
-                Dim bTest As IImaging.IImage = Nothing
+                Dim bTest As IImage = Nothing
                 IImaging.ImagingFactory.GetImaging.CreateImageFromFile(FileName, bTest)
 
                 bTest.Draw(Hdc, New Rectangle(X, Y, X + W, Y + H), IntPtr.Zero)
@@ -259,11 +259,13 @@ NOPE:
             Try
                 Dim Gfx As PDA.Drawing.Graphics = FromImage(Dest, ClearColor)
                 Dim Hdc As IntPtr
-                Dim bTest As IImaging.IImage = Nothing
+                Dim bTest As IImage = Nothing
                 If Not ClearColor = Color.Transparent Then Gfx.Clear(ClearColor)
-                Hdc = Gfx.BaseGraphics.GetHdc
-
+                ' The image is made before the device context is taken, so a failure leaves the
+                ' Graphics free to be disposed.
                 IImaging.ImagingFactory.GetImaging.CreateImageFromFile(FileName, bTest)
+
+                Hdc = Gfx.BaseGraphics.GetHdc
 
                 bTest.Draw(Hdc, New Rectangle(X, Y, X + W, Y + H), IntPtr.Zero)
                 ' The device context is released before the wrapper disposes the Graphics it came

@@ -102,7 +102,7 @@ Public Class Battery
         Dim s As SizeF = G.MeasureString(Me.Value & "%", Me.Font)
         G.DrawString(Me.Value & "%", Me.Font, New SolidBrush(bTextColor), pX + (pW / 2 - (s.Width / 2)), pY + (pH / 2 - (s.Height / 2)))
         '' Pole
-        G.FillRectangle(New System.Drawing.SolidBrush(BaseColor), pX + pW, pY + (pH / 2 - EndCapTop * 4), (PadY / 2), EndCapTop * 8)
+        G.FillRectangle(New System.Drawing.SolidBrush(BaseColor), pX + pW, CInt(pY + (pH / 2 - EndCapTop * 4)), CInt(PadY / 2), EndCapTop * 8)
 
 
         G.Dispose()

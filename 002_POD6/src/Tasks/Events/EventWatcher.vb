@@ -198,24 +198,33 @@ Public Class EventWatcher
     Public Shared Function GetBatteryStrength() As Integer
         Dim ps As SYSTEM_POWER_STATUS_EX
         ' fUpdate False returns the cached status instead of querying the driver.
-        If GetSystemPowerStatusEx(ps, False) = True Then
-            Dim nPower As Integer = ps.BatteryLifePercent
-            ' 255 means unknown; clamping reports it as 100.
-            If nPower > 100 Then nPower = 100
-            Return nPower
-        Else
+        ' A call that fails outright (no coredll here) counts as a failed read.
+        Try
+            If GetSystemPowerStatusEx(ps, False) = True Then
+                Dim nPower As Integer = ps.BatteryLifePercent
+                ' 255 means unknown; clamping reports it as 100.
+                If nPower > 100 Then nPower = 100
+                Return nPower
+            Else
+                Return -1
+            End If
+        Catch ex As Exception
             Return -1
-        End If
+        End Try
     End Function
     Public Shared Function GetBatteryCharging() As Integer
         Dim ps As SYSTEM_POWER_STATUS_EX
-        If GetSystemPowerStatusEx(ps, False) = True Then
-            ' Any nonzero status, including unknown (255), counts as charging, and True converts
-            ' to -1 on return.
-            Return ps.ACLineStatus <> 0
-        Else
+        Try
+            If GetSystemPowerStatusEx(ps, False) = True Then
+                ' Any nonzero status, including unknown (255), counts as charging, and True converts
+                ' to -1 on return.
+                Return ps.ACLineStatus <> 0
+            Else
+                Return -1
+            End If
+        Catch ex As Exception
             Return -1
-        End If
+        End Try
     End Function
 
 

@@ -37,10 +37,11 @@ Public MustInherit Class ThreadCycle
     Private Delegate Sub CallBackMonitor()
     Private Sub RaiseMonitor()
         ' Invoke blocks until the handlers return, so the delay is the gap between runs, not a
-        ' fixed period.
-        If Owner.InvokeRequired Then
+        ' fixed period. Under Mono a form reports no InvokeRequired while its Load runs, and its
+        ' Invoke then runs in place, so the monitor thread recognises itself and posts the call.
+        If Owner.InvokeRequired OrElse System.Threading.Thread.CurrentThread Is Thread Then
             Dim cb As New CallBackMonitor(AddressOf RaiseMonitor)
-            Owner.Invoke(cb)
+            Owner.EndInvoke(Owner.BeginInvoke(cb))
         Else
             RaiseEvent InThread(Owner, Me)
         End If

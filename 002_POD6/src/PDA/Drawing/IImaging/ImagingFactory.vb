@@ -12,6 +12,8 @@ Namespace PDA.Drawing.IImaging
         ''' </summary>
         Public Shared Function GetImaging() As IImagingFactory
             If (factory Is Nothing) Then
+                ' Mono has no COM: creating the class there aborts the runtime instead of throwing.
+                If Environment.OSVersion.Platform = PlatformID.Unix Then Throw New PlatformNotSupportedException("COM imaging")
                 Dim imgFactoryCLSID As New Guid("327ABDA8-072B-11D3-9D7B-0000F81EF32E")
                 Dim Imaging As Type = Type.GetTypeFromCLSID(imgFactoryCLSID)
                 factory = CType(Activator.CreateInstance(Imaging), IImagingFactory)

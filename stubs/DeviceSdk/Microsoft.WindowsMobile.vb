@@ -1,0 +1,41 @@
+Imports System.Drawing.Imaging
+Imports System.Xml
+
+' Stand-ins for Windows Mobile's Microsoft.WindowsMobile.Configuration (device provisioning) and
+' Microsoft.WindowsMobile.Forms (the camera capture dialog). Nothing here provisions a device; the
+' capture dialog has no camera and saves a blank JPEG as its photo.
+Namespace Microsoft.WindowsMobile.Configuration
+    Public Class ConfigurationManager
+        Public Shared Function ProcessConfiguration(ByVal ConfigDoc As XmlDocument, ByVal Metadata As Boolean) As XmlDocument
+            Return ConfigDoc
+        End Function
+    End Class
+End Namespace
+
+Namespace Microsoft.WindowsMobile.Forms
+    Public Enum CameraCaptureMode
+        Still = 0
+    End Enum
+
+    Public Class CameraCaptureDialog
+        Implements IDisposable
+
+        Public Mode As CameraCaptureMode
+        Public Owner As Control
+        Public InitialDirectory As String = String.Empty
+        Public Title As String
+        Public FileName As String = String.Empty
+
+        Public Function ShowDialog() As DialogResult
+            FileName = IO.Path.Combine(InitialDirectory, DateTime.Now.Ticks & ".jpg")
+            Using Photo As New Bitmap(640, 480)
+                Graphics.FromImage(Photo).Clear(Color.White)
+                Photo.Save(FileName, ImageFormat.Jpeg)
+            End Using
+            Return DialogResult.OK
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+End Namespace

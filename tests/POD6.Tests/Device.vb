@@ -1,0 +1,211 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' POD6 running in this process as its own start runs it (My.MyApplication's Main), on a UI
+''' thread of its own. Tests act on it as a user would, through the form's message loop: menu
+''' taps, text and Enter in fields, button presses and answers to its dialogs. Actions that may
+''' open a dialog are posted, so the test thread stays free to answer it.
+''' </summary>
+Public Class Device
+    Public Shared Main As Form
+    Public Shared ReadOnly AppDir As String = Path.GetDirectoryName(GetType(POD6.MainFrm).Assembly.Location) & "/"
+    Public Const ConfigFile As String = "/Program Files/pod6/config2.xml"
+
+    Private Shared ReadOnly Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+
+    ''' <summary>
+    ''' Starts the program once per test run on a device with no data and no one logged in. The
+    ''' settings file points it at the back end on this machine; auto sync is off unless a test
+    ''' starts it.
+    ''' </summary>
+    Public Shared Sub Start()
+        If Main IsNot Nothing Then Exit Sub
+        For Each Folder As String In {"Transactions", "Attachments"}
+            If Directory.Exists(AppDir & Folder) Then Directory.Delete(AppDir & Folder, True)
+        Next
+        If File.Exists(AppDir & "elrolor.sql") Then File.Delete(AppDir & "elrolor.sql")
+        File.WriteAllText(AppDir & "Config.txt", Backend.Customer)
+        Directory.CreateDirectory(Path.GetDirectoryName(ConfigFile))
+        File.WriteAllText(ConfigFile, "<Configuration><ServiceURL>" & Backend.ServiceUrl & "</ServiceURL>" & _
+                          "<EnableAutoSync>false</EnableAutoSync></Configuration>")
+
+        Dim UI As New Thread(AddressOf RunProgram)
+        UI.SetApartmentState(ApartmentState.STA)
+        UI.IsBackground = True
+        UI.Start()
+        Dim Until As Date = Date.Now.AddSeconds(60)
+        Do While Main Is Nothing
+            If Date.Now > Until Then Throw New TimeoutException("POD6 did not start")
+            Thread.Sleep(200)
+            For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                If TypeOf F Is POD6.MainFrm AndAlso F.IsHandleCreated Then Main = F
+            Next
+        Loop
+        WaitFor(Function() MainMenu().Items.MenuItems.Count > 0)
+    End Sub
+
+    Private Shared Sub RunProgram()
+        Dim Start As Type = GetType(POD6.MainFrm).Assembly.GetType("POD6.My.MyApplication")
+        Start.GetMethod("Main", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, New Object() {New String() {}})
+    End Sub
+
+#Region "Message loop"
+    Public Shared Function OnUI(Of T)(ByVal Work As Func(Of T)) As T
+        Return CType(Main.Invoke(Work), T)
+    End Function
+
+    Public Shared Sub Post(ByVal Work As Action)
+        Main.BeginInvoke(Work)
+    End Sub
+
+    ''' <summary>
+    ''' Polls Check on the UI thread until it gives something other than Nothing or False.
+    ''' </summary>
+    Public Shared Function WaitFor(Of T)(ByVal Check As Func(Of T), Optional ByVal Seconds As Integer = 30) As T
+        Dim Until As Date = Date.Now.AddSeconds(Seconds)
+        Do
+            Dim Found As T = OnUI(Check)
+            If Found IsNot Nothing AndAlso Not Found.Equals(False) Then Return Found
+            If Date.Now > Until Then Throw New TimeoutException("Waited in vain for " & Check.Method.Name)
+            Thread.Sleep(100)
+        Loop
+    End Function
+#End Region
+
+#Region "Finding controls"
+    ''' <summary>
+    ''' The first visible control of that type name, front-most first.
+    ''' </summary>
+    Public Shared Function Find(ByVal TypeName As String, Optional ByVal Root As Control = Nothing) As Control
+        If Root Is Nothing Then Root = Main
+        For Each C As Control In Root.Controls
+            If Not C.Visible OrElse C.IsDisposed Then Continue For
+            If C.GetType.Name = TypeName Then Return C
+            Dim Inner As Control = Find(TypeName, C)
+            If Inner IsNot Nothing Then Return Inner
+        Next
+        Return Nothing
+    End Function
+
+    Public Shared Function Named(ByVal Root As Control, ByVal Name As String) As Control
+        Return Root.Controls.Find(Name, True).FirstOrDefault()
+    End Function
+
+    ''' <summary>
+    ''' Waits for the view of that type at the front of the main form, and for its field Name.
+    ''' </summary>
+    Public Shared Function View(ByVal TypeName As String) As Control
+        Return WaitFor(Function() Find(TypeName))
+    End Function
+
+    Public Shared Function Field(ByVal Owner As Control, ByVal Name As String) As Control
+        Return OnUI(Function() Named(Owner, Name))
+    End Function
+
+    Public Shared Function TextOf(ByVal Owner As Control, ByVal Name As String) As String
+        Return OnUI(Function() Named(Owner, Name).Text)
+    End Function
+
+    Public Shared Function MainMenu() As POD6.MenuView
+        Return CType(Named(Main, "MenuView1"), POD6.MenuView)
+    End Function
+
+    Public Shared Function MenuCaptions(Optional ByVal Menu As POD6.MenuView = Nothing) As String()
+        Return OnUI(Function() If(Menu, MainMenu()).Items.MenuItems.Select(Function(I) I.Text).ToArray())
+    End Function
+#End Region
+
+#Region "Acting"
+    Private Shared Sub Raise(ByVal Target As Control, ByVal Handler As String, ByVal Args As EventArgs)
+        GetType(Control).GetMethod(Handler, Hidden).Invoke(Target, New Object() {Args})
+    End Sub
+
+    ''' <summary>
+    ''' A tap on a button or key: posted, since it may open a dialog that waits for an answer.
+    ''' </summary>
+    Public Shared Sub Press(ByVal Target As Control)
+        Post(Sub() Raise(Target, "OnClick", EventArgs.Empty))
+    End Sub
+
+    Public Shared Sub Press(ByVal Owner As Control, ByVal Name As String)
+        Press(Field(Owner, Name))
+    End Sub
+
+    Public Shared Sub SetText(ByVal Owner As Control, ByVal Name As String, ByVal Text As String)
+        OnUI(Sub() Named(Owner, Name).Text = Text)
+    End Sub
+
+    Private Shared Sub OnUI(ByVal Work As Action)
+        Main.Invoke(Work)
+    End Sub
+
+    ''' <summary>
+    ''' What a scanner or the hardware keys do: the text, then Enter as KeyDown and KeyPress of
+    ''' the field's text box.
+    ''' </summary>
+    Public Shared Sub Enter(ByVal Owner As Control, ByVal Name As String, ByVal Text As String)
+        Dim Target As Control = Field(Owner, Name)
+        Post(Sub()
+                 Target.Text = Text
+                 Dim Box As Control = If(TypeOf Target Is System.Windows.Forms.TextBox, Target, Target.Controls.OfType(Of System.Windows.Forms.TextBox).First())
+                 Raise(Box, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                 Raise(Box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+             End Sub)
+    End Sub
+
+    Public Shared Sub Mouse(ByVal Target As Control, ByVal Handler As String, ByVal X As Integer, ByVal Y As Integer)
+        OnUI(Sub() Raise(Target, Handler, New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0)))
+    End Sub
+
+    ''' <summary>
+    ''' Taps the menu item with that caption, dragging the menu first when the item is out of
+    ''' sight, as a finger would.
+    ''' </summary>
+    Public Shared Sub TapMenu(ByVal Caption As String, Optional ByVal Menu As POD6.MenuView = Nothing)
+        If Menu Is Nothing Then Menu = OnUI(Function() MainMenu())
+        Dim Slider As POD6.CanvasSlider = CType(Field(Menu, "Slider"), POD6.CanvasSlider)
+        Dim Screen As Control = OnUI(Function() Slider.Controls(0))
+        Dim Item As POD6.MenuView.MenuItem = WaitFor(Function() Menu.Items.MenuItems.FirstOrDefault(Function(I) I.Text = Caption AndAlso I.HitRegion IsNot Nothing))
+        Dim X As Integer = Item.Dest.X + Item.Dest.Width \ 2
+        Dim Middle As Integer = OnUI(Function() Screen.Height) \ 2
+        Dim Y As Integer = Item.Dest.Y + Item.Dest.Height \ 2 + OnUI(Function() Slider.CurrentY)
+        If Y < 10 OrElse Y > Middle * 2 - 10 Then
+            Mouse(Screen, "OnMouseDown", X, Middle)
+            Mouse(Screen, "OnMouseMove", X, Middle * 2 - Y)
+            Mouse(Screen, "OnMouseUp", X, Middle * 2 - Y)
+            Dim Last As Integer = Integer.MinValue
+            Do Until OnUI(Function() Slider.CurrentY) = Last
+                Last = OnUI(Function() Slider.CurrentY)
+                Thread.Sleep(300)
+            Loop
+            Y = Item.Dest.Y + Item.Dest.Height \ 2 + Last
+        End If
+        Mouse(Screen, "OnMouseDown", X, Y)
+        Mouse(Screen, "OnMouseUp", X, Y)
+    End Sub
+
+    ''' <summary>
+    ''' Waits for the program's own message box, presses the button with that caption and returns
+    ''' the message it showed.
+    ''' </summary>
+    Public Shared Function Answer(ByVal Caption As String) As String
+        Dim Box As Control = WaitFor(Function() Find("MessageBoxController"))
+        Dim Body As String = TextOf(Box, "BodyTx")
+        Press(OnUI(Function() Named(Box, "Footer").Controls.Cast(Of Control).First(Function(B) B.Text.Split("$"c)(0) = Caption)))
+        WaitFor(Function() Box.IsDisposed)
+        Return Body
+    End Function
+
+    ''' <summary>
+    ''' The same for the program's input box: the text goes into its field first.
+    ''' </summary>
+    Public Shared Sub AnswerInput(ByVal Text As String, Optional ByVal Caption As String = "OK")
+        Dim Box As Control = WaitFor(Function() Find("InputController"))
+        OnUI(Sub() Named(Box, "InputBase").Controls(0).Text = Text)
+        Press(OnUI(Function() Named(Box, "Footer").Controls.Cast(Of Control).First(Function(B) B.Text.Split("$"c)(0) = Caption)))
+        WaitFor(Function() Box.IsDisposed)
+    End Sub
+#End Region
+End Class
