@@ -7,7 +7,7 @@ Public Class KeyBoardEntry
     Inherits UserControl
 
     Protected WithEvents InputBox As New System.Windows.Forms.TextBox
-    Private WithEvents KeyButton As New Button
+    Private WithEvents KeyButton As New Label
     Private _NumericOnly As Boolean = False
     Private _ActivationByButton As Boolean = True
 
@@ -21,9 +21,10 @@ Public Class KeyBoardEntry
     Public Sub New()
         InputBox.Dock = DockStyle.Fill
         KeyButton.Dock = DockStyle.Right
-        KeyButton.Width = 22
+        KeyButton.Width = 30
         KeyButton.Text = "kb"
-        KeyButton.TabStop = False
+        KeyButton.TextAlign = ContentAlignment.MiddleCenter
+        KeyButton.BorderStyle = BorderStyle.FixedSingle
         Controls.Add(InputBox)
         Controls.Add(KeyButton)
     End Sub

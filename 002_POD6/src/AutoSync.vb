@@ -13,6 +13,7 @@ Public Class AutoSync
     Private Shared Sub InitNetwork()
                 Globals.LoadConfig()
                 wService = New ElroLor()
+                wService.Url = Globals.Config.ServiceURL
 
                 If Len(Globals.Config.proxy) > 0 Then
                    
@@ -60,6 +61,13 @@ Public Class AutoSync
     Public Shared Sub StartAutoSync()
         ' poke the thread to carry on.
         SpinCount = 0
+        ' The loop itself starts once, and only when the settings enable auto sync.
+        If Globals.Config.EnableAutoSync AndAlso IsNothing(Thread) Then
+            isRunning = True
+            Thread = New System.Threading.Thread(AddressOf InThread)
+            Thread.IsBackground = True
+            Thread.Start()
+        End If
     End Sub
     ' Stop autosync
     Public Shared Sub StopAutoSync()

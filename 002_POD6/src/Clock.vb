@@ -22,8 +22,12 @@ Public Class Clock
 
         End Try
 
-        DateAndTime.Today = dtObj
-        DateAndTime.TimeOfDay = dtObj
+        ' Where the platform refuses to set the clock (as Mono does), the clock stays as it is.
+        Try
+            DateAndTime.Today = dtObj
+            DateAndTime.TimeOfDay = dtObj
+        Catch ex As PlatformNotSupportedException
+        End Try
     End Sub
     Public Shared Function GetTime() As Long
         ' Rebuilding from the parts drops milliseconds, so the ticks are whole seconds of local

@@ -10,7 +10,7 @@ Public Class MainFrm
         ' In this copy the downloaded archive is extracted over the main install, the main
         ' executable is started, and this process is killed. The form never loads, so Load and
         ' auto sync never run here.
-        If LCase(Paths.ExecutablePath) = "\program files\podupdates\" Then 'do the update thingo
+        If LCase(Replace(Paths.ExecutablePath, "/", "\")) = "\program files\podupdates\" Then 'do the update thingo
             Try
                 Dim Success As Boolean = False
                 Try

@@ -16,6 +16,7 @@ Public Module ServiceModule
         System.Net.ServicePointManager.CertificatePolicy = New trustedCertificatePolicy
         Globals.LoadConfig()
         wService = New service.ElroLor
+        wService.Url = Globals.Config.ServiceURL
 
         If Len(Globals.Config.proxy) > 0 Then
             Try
