@@ -3,7 +3,8 @@
 ''' </summary>
 Public Class SlidingText
     Inherits System.Windows.Forms.UserControl
-    Private Tx As String
+    ' Empty rather than Nothing before the first Text: Mono cannot create a window without text.
+    Private Tx As String = String.Empty
 
     ''' <summary>
     ''' The getter returns the stored Tx, not TextLabel's current contents.

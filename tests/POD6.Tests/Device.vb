@@ -10,7 +10,11 @@ Imports System.Threading
 ''' </summary>
 Public Class Device
     Public Shared Main As Form
-    Public Shared ReadOnly AppDir As String = Path.GetDirectoryName(GetType(POD6.MainFrm).Assembly.Location) & "/"
+    ''' <summary>
+    ''' The menu as the program first showed it.
+    ''' </summary>
+    Public Shared StartMenu As String()
+    Public Shared ReadOnly AppDir As String = Path.GetDirectoryName(New Uri(GetType(POD6.MainFrm).Assembly.CodeBase).LocalPath) & "/"
     Public Const ConfigFile As String = "/Program Files/pod6/config2.xml"
 
     Private Shared ReadOnly Hidden As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
@@ -25,11 +29,8 @@ Public Class Device
         For Each Folder As String In {"Transactions", "Attachments"}
             If Directory.Exists(AppDir & Folder) Then Directory.Delete(AppDir & Folder, True)
         Next
-        If File.Exists(AppDir & "elrolor.sql") Then File.Delete(AppDir & "elrolor.sql")
+        Wipe()
         File.WriteAllText(AppDir & "Config.txt", Backend.Customer)
-        Directory.CreateDirectory(Path.GetDirectoryName(ConfigFile))
-        File.WriteAllText(ConfigFile, "<Configuration><ServiceURL>" & Backend.ServiceUrl & "</ServiceURL>" & _
-                          "<EnableAutoSync>false</EnableAutoSync></Configuration>")
 
         Dim UI As New Thread(AddressOf RunProgram)
         UI.SetApartmentState(ApartmentState.STA)
@@ -44,6 +45,31 @@ Public Class Device
             Next
         Loop
         WaitFor(Function() MainMenu().Items.MenuItems.Count > 0)
+        StartMenu = MenuCaptions()
+    End Sub
+
+    ''' <summary>
+    ''' A device that has never synced: no database, and settings that only name the back end.
+    ''' </summary>
+    Public Shared Sub Wipe()
+        If File.Exists(AppDir & "elrolor.sql") Then File.Delete(AppDir & "elrolor.sql")
+        Directory.CreateDirectory(Path.GetDirectoryName(ConfigFile))
+        File.WriteAllText(ConfigFile, "<Configuration><ServiceURL>" & Backend.ServiceUrl & "</ServiceURL>" & _
+                          "<EnableAutoSync>false</EnableAutoSync></Configuration>")
+    End Sub
+
+    ''' <summary>
+    ''' The program at its main menu, synced once with the back end and with User logged in.
+    ''' </summary>
+    Public Shared Sub Ready(Optional ByVal User As String = "postman", Optional ByVal Password As String = "1234")
+        Backend.Start()
+        Start()
+        If MenuCaptions().Contains("Back") Then TapMenu("Back")
+        If Not File.Exists(AppDir & "elrolor.sql") Then Press(Sync("Sync Device"), "DoneCmd")
+        If POD6.Globals.CurrentUser.Username <> User Then
+            If MenuCaptions().Contains("Logout") Then Logout()
+            Login(User, Password)
+        End If
     End Sub
 
     Private Shared Sub RunProgram()
@@ -68,7 +94,7 @@ Public Class Device
         Do
             Dim Found As T = OnUI(Check)
             If Found IsNot Nothing AndAlso Not Found.Equals(False) Then Return Found
-            If Date.Now > Until Then Throw New TimeoutException("Waited in vain for " & Check.Method.Name)
+            If Date.Now > Until Then Throw New TimeoutException("Waited in vain; on screen: " & OnUI(Function() Tree(Main)))
             Thread.Sleep(100)
         Loop
     End Function
@@ -89,6 +115,12 @@ Public Class Device
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' What is on screen, as nested type names, for a failure's message.
+    ''' </summary>
+    Public Shared Function Tree(ByVal C As Control) As String
+        Return C.GetType.Name & If(C.Visible, "", "(hidden)") & "[" & String.Join(",", C.Controls.Cast(Of Control).Where(Function(X) Not TypeOf X Is Label).Select(Function(X) Tree(X))) & "]"
+    End Function
     Public Shared Function Named(ByVal Root As Control, ByVal Name As String) As Control
         Return Root.Controls.Find(Name, True).FirstOrDefault()
     End Function
@@ -126,6 +158,7 @@ Public Class Device
     ''' A tap on a button or key: posted, since it may open a dialog that waits for an answer.
     ''' </summary>
     Public Shared Sub Press(ByVal Target As Control)
+        WaitFor(Function() Target.Enabled AndAlso Target.Visible)
         Post(Sub() Raise(Target, "OnClick", EventArgs.Empty))
     End Sub
 
@@ -196,6 +229,48 @@ Public Class Device
         Press(OnUI(Function() Named(Box, "Footer").Controls.Cast(Of Control).First(Function(B) B.Text.Split("$"c)(0) = Caption)))
         WaitFor(Function() Box.IsDisposed)
         Return Body
+    End Function
+
+    ''' <summary>
+    ''' Waits for VB's own MsgBox (Mono's MessageBox form), presses the button with that caption
+    ''' and returns its message.
+    ''' </summary>
+    Public Shared Function AnswerMsgBox(ByVal Caption As String) As String
+        Dim Box As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType.Name = "MessageBoxForm"))
+        Dim Message As String = OnUI(Function() CStr(Box.GetType.GetField("msgbox_text", Hidden).GetValue(Box)))
+        Dim Choice As Button = OnUI(Function() CType(Box.GetType.GetField("buttons", Hidden).GetValue(Box), Button()).First(Function(B) B IsNot Nothing AndAlso B.Text.Replace("&", "") = Caption))
+        Post(Sub() Choice.PerformClick())
+        WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Contains(Box))
+        Return Message
+    End Function
+
+    ''' <summary>
+    ''' Runs Sync Device or Quick Sync from the menu until it ends, and leaves its view open.
+    ''' </summary>
+    Public Shared Function Sync(ByVal Caption As String) As Control
+        TapMenu(Caption)
+        Dim View As Control = Device.View("SyncDevice")
+        WaitFor(Function() Named(View, "StatusTx").Text = "Sync Completed" OrElse Named(View, "StatusTx").Text = "Sync Failed", 120)
+        Return View
+    End Function
+
+    Public Shared Sub Login(ByVal User As String, ByVal Password As String)
+        TapMenu("Login")
+        Press(View("SelectUserView"), "CancelCmd")
+        Dim Login As Control = View("UserLogin")
+        SetText(Login, "UsernameTx", User)
+        Enter(Login, "PasswordTx", Password)
+        WaitFor(Function() Login.IsDisposed)
+    End Sub
+
+    Public Shared Sub Logout()
+        TapMenu("Logout")
+        Answer("Yes")
+        WaitFor(Function() MainMenu().Items.MenuItems.Any(Function(I) I.Text = "Login"))
+    End Sub
+
+    Public Shared Function Status() As String
+        Return TextOf(Main, "StatusTx")
     End Function
 
     ''' <summary>

@@ -4,8 +4,9 @@ Public Class StartTests
     <Fact>
     Public Sub StartShowsLoggedOutMenuAndATapOpensItsView()
         Device.Start()
-        Assert.Equal(New String() {"Login", "Sync Device", "Quick Sync", "Exit", "Settings"}, Device.MenuCaptions())
+        Assert.Equal(New String() {"Login", "Sync Device", "Quick Sync", "Exit", "Settings"}, Device.StartMenu)
 
+        If Device.MenuCaptions().Contains("Logout") Then Device.Logout()
         Device.TapMenu("Login")
         Dim Picker As Control = Device.View("SelectUserView")
         Device.Press(Picker, "CancelCmd")
