@@ -142,7 +142,9 @@ Partial Public Class CameraController
             ' keep this display size, not the camera's resolution.
             Me.CurrentDisplayedImage = New Bitmap(PB.ClientRectangle.Width, PB.ClientRectangle.Height)
             Dim G As Graphics = Graphics.FromImage(Me.CurrentDisplayedImage)
-            Dim MIMG As New Bitmap(FilePath)
+            ' Image files go through managed streams: GDI+ opens paths itself, where Mono's
+            ' MONO_IOMAP does not reach device paths such as \Cache\.
+            Dim MIMG As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(FilePath)))
 
             G.DrawImage(MIMG, New Rectangle(0, 0, Me.CurrentDisplayedImage.Width, Me.CurrentDisplayedImage.Height), New Rectangle(0, 0, MIMG.Width, MIMG.Height), GraphicsUnit.Pixel)
 
@@ -282,7 +284,7 @@ TakeAnotherPhoto:
                 Dim G As Graphics = PreviewBox.CreateGraphics()
                 G.Clear(Color.Black)
 
-                Dim M As New Bitmap(SavedFile)
+                Dim M As New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(SavedFile)))
                 G.DrawImage(M, New Rectangle(0, 0, Me.ClientRectangle.Width, Me.ClientRectangle.Height), New Rectangle(0, 0, M.Width, M.Height), GraphicsUnit.Pixel)
 
                 M.Dispose()
@@ -490,7 +492,9 @@ PhotoDone:
         ' removed first.
         FilePath = Me.Images(SelectedImageIndex) & ".ant"
         If System.IO.File.Exists(FilePath) Then System.IO.File.Delete(FilePath)
-        CurrentDisplayedImage.Save(FilePath, System.Drawing.Imaging.ImageFormat.Jpeg)
+        Using Target As IO.FileStream = IO.File.Create(FilePath)
+            CurrentDisplayedImage.Save(Target, System.Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
 
         hasAnnotation = False
     End Sub

@@ -22,6 +22,9 @@ Partial Public Class GDIButton
     ''' for a paint message.
     ''' </summary>
     Private Sub GDIButton_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+        ' Mono raises Click while the button still holds the mouse, so the dialogs the program
+        ' opens from a Click (waiting in DoEvents) would get no taps: the button does not hold it.
+        Capture = False
         isMouseDown = True
         DoPaint()
     End Sub

@@ -166,8 +166,8 @@ Public Class IncomingView
             CancelCmd.Text = "Cancel"
             NextCmd.Text = "Next"
         ElseIf Index = 1 Then
-            FirstNameTx.Text = Grid(CurrentRowIndex, 0) & ""
-            LastNameTx.Text = Grid(CurrentRowIndex, 1) & ""
+            FirstNameTx.Text = Grid(CurrentRowIndex, 1) & ""
+            LastNameTx.Text = Grid(CurrentRowIndex, 0) & ""
             LocationLblTx.Text = Grid(CurrentRowIndex, 2) & ""
             PhoneLbl.Text = Grid(CurrentRowIndex, 3) & ""
             EmailLbl.Text = Grid(CurrentRowIndex, 4) & ""
@@ -352,8 +352,8 @@ Public Class IncomingView
             ' at least one scan.
             PacksLbl.Text = ScanListTx.Items.Count
 
-            FirstNameLbl.Text = Grid(CurrentRowIndex, 0) & ""
-            lastNameLbl.Text = Grid(CurrentRowIndex, 1) & ""
+            FirstNameLbl.Text = Grid(CurrentRowIndex, 1) & ""
+            lastNameLbl.Text = Grid(CurrentRowIndex, 0) & ""
             LocationTx.Text = Grid(CurrentRowIndex, 2) & ""
             PhoneNumLbl.Text = Grid(CurrentRowIndex, 3) & ""
             EmailAddrLbl.Text = Grid(CurrentRowIndex, 4) & ""

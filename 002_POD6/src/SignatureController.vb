@@ -184,7 +184,11 @@ Public Class SignatureController
         ' The file is named by tick count and is left on disk for the event handler. The bitmap is
         ' disposed first, so only the path is passed on.
         Dim NewFilePath As String = TempDirectory & DateTime.Now.Ticks & ".sig.jpg"
-        CurrentDisplayedImage.Save(NewFilePath, System.Drawing.Imaging.ImageFormat.Jpeg)
+        ' Saved through a managed stream: GDI+ opens paths itself, where Mono's MONO_IOMAP does
+        ' not reach device paths such as \Cache\.
+        Using Target As IO.FileStream = IO.File.Create(NewFilePath)
+            CurrentDisplayedImage.Save(Target, System.Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
         PB.Image = Nothing
         CurrentDisplayedImage.Dispose()
         CurrentDisplayedImage = Nothing

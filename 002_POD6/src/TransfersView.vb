@@ -151,7 +151,7 @@ Public Class TransfersView
                     Case "Next Batch"
                         'Next batch
                         _TransitID = String.Empty
-                        MainFrm.StartTransfers2()
+                        MainFrm.StartTransfers()
                         If SaveTransaction() Then Me.Dispose()
                     Case Else
                         'Completed. Load main screen

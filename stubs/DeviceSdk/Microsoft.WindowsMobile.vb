@@ -28,9 +28,9 @@ Namespace Microsoft.WindowsMobile.Forms
 
         Public Function ShowDialog() As DialogResult
             FileName = IO.Path.Combine(InitialDirectory, DateTime.Now.Ticks & ".jpg")
-            Using Photo As New Bitmap(640, 480)
+            Using Photo As New Bitmap(640, 480), Target As IO.FileStream = IO.File.Create(FileName)
                 Graphics.FromImage(Photo).Clear(Color.White)
-                Photo.Save(FileName, ImageFormat.Jpeg)
+                Photo.Save(Target, ImageFormat.Jpeg)
             End Using
             Return DialogResult.OK
         End Function

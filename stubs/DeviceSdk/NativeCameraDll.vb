@@ -40,9 +40,9 @@ Namespace NativeCameraDll.Camera
         End Sub
 
         Public Function stillImage(ByVal FileName As String) As Boolean
-            Using Photo As New Bitmap(640, 480)
+            Using Photo As New Bitmap(640, 480), Target As IO.FileStream = IO.File.Create(FileName)
                 Graphics.FromImage(Photo).Clear(Color.White)
-                Photo.Save(FileName, ImageFormat.Jpeg)
+                Photo.Save(Target, ImageFormat.Jpeg)
             End Using
             Return True
         End Function

@@ -82,9 +82,28 @@ Public Class Device
         Return CType(Main.Invoke(Work), T)
     End Function
 
+    ''' <summary>
+    ''' Runs Work on the UI thread and waits, as a user would, until it is through or has left
+    ''' a dialog waiting for an answer. What it throws comes out of the next wait.
+    ''' </summary>
     Public Shared Sub Post(ByVal Work As Action)
-        Main.BeginInvoke(Work)
+        Dim Finished As Boolean = False
+        Main.BeginInvoke(New Action(Sub()
+                                        Try
+                                            Work()
+                                        Catch ex As Exception
+                                            Failure = ex
+                                        End Try
+                                        Finished = True
+                                    End Sub))
+        WaitFor(Function() Finished OrElse Asking())
     End Sub
+    Private Shared Failure As Exception
+
+    Private Shared Function Asking() As Boolean
+        Return Find("MessageBoxController") IsNot Nothing OrElse Find("InputController") IsNot Nothing OrElse _
+               Find("SelectRcpt") IsNot Nothing OrElse Application.OpenForms.Cast(Of Form).Any(Function(F) F.GetType.Name = "MessageBoxForm")
+    End Function
 
     ''' <summary>
     ''' Polls Check on the UI thread until it gives something other than Nothing or False.
@@ -92,6 +111,11 @@ Public Class Device
     Public Shared Function WaitFor(Of T)(ByVal Check As Func(Of T), Optional ByVal Seconds As Integer = 30) As T
         Dim Until As Date = Date.Now.AddSeconds(Seconds)
         Do
+            If Failure IsNot Nothing Then
+                Dim Thrown As Exception = Failure
+                Failure = Nothing
+                Throw New InvalidOperationException("The program failed: " & Thrown.ToString(), Thrown)
+            End If
             Dim Found As T = OnUI(Check)
             If Found IsNot Nothing AndAlso Not Found.Equals(False) Then Return Found
             If Date.Now > Until Then Throw New TimeoutException("Waited in vain; on screen: " & OnUI(Function() Tree(Main)))
@@ -129,7 +153,11 @@ Public Class Device
     ''' Waits for the view of that type at the front of the main form, and for its field Name.
     ''' </summary>
     Public Shared Function View(ByVal TypeName As String) As Control
-        Return WaitFor(Function() Find(TypeName))
+        Dim Found As Control = WaitFor(Function() Find(TypeName))
+        ' Views show themselves before their Init is through; a user looks before acting.
+        Thread.Sleep(300)
+        OnUI(Function() True)
+        Return Found
     End Function
 
     Public Shared Function Field(ByVal Owner As Control, ByVal Name As String) As Control
@@ -170,7 +198,7 @@ Public Class Device
         OnUI(Sub() Named(Owner, Name).Text = Text)
     End Sub
 
-    Private Shared Sub OnUI(ByVal Work As Action)
+    Public Shared Sub OnUI(ByVal Work As Action)
         Main.Invoke(Work)
     End Sub
 
@@ -180,6 +208,7 @@ Public Class Device
     ''' </summary>
     Public Shared Sub Enter(ByVal Owner As Control, ByVal Name As String, ByVal Text As String)
         Dim Target As Control = Field(Owner, Name)
+        WaitFor(Function() Target.Enabled AndAlso Target.Visible)
         Post(Sub()
                  Target.Text = Text
                  Dim Box As Control = If(TypeOf Target Is System.Windows.Forms.TextBox, Target, Target.Controls.OfType(Of System.Windows.Forms.TextBox).First())
@@ -192,6 +221,57 @@ Public Class Device
         OnUI(Sub() Raise(Target, Handler, New MouseEventArgs(MouseButtons.Left, 1, X, Y, 0)))
     End Sub
 
+    Public Shared Sub Tap(ByVal Target As Control, ByVal X As Integer, ByVal Y As Integer)
+        Mouse(Target, "OnMouseDown", X, Y)
+        Mouse(Target, "OnMouseUp", X, Y)
+    End Sub
+
+    ''' <summary>
+    ''' Taps the row with that text in one of the program's lists; rows are as tall as the list
+    ''' draws them for this screen.
+    ''' </summary>
+    Public Shared Sub TapListItem(ByVal List As Control, ByVal Text As String)
+        Dim Rows As POD6.GDIListBox = CType(List, POD6.GDIListBox)
+        Dim Index As Integer = WaitFor(Function() Rows.Items.FindIndex(Function(I) I.Text = Text) + 1) - 1
+        Dim Area As Rectangle = Screen.PrimaryScreen.WorkingArea
+        Dim Row As Integer = 60
+        If Area.Width = 240 AndAlso Area.Height = 294 Then Row = 30
+        If Area.Width = 240 AndAlso Area.Height = 302 Then Row = 34
+        Tap(List, OnUI(Function() List.Width) \ 2, Index * Row + Row \ 2)
+    End Sub
+
+    Public Shared Sub TapGridRow(ByVal Grid As Control, ByVal Row As Integer)
+        Dim Cell As Rectangle = OnUI(Function() CType(Grid, DataGrid).GetCellBounds(Row, 0))
+        Tap(Grid, Cell.X + Cell.Width \ 2, Cell.Y + Cell.Height \ 2)
+    End Sub
+
+    ''' <summary>
+    ''' Signs on the program's signature pad with a stroke of the pen and the signatory's name.
+    ''' </summary>
+    Public Shared Sub Sign(ByVal Pad As Control, ByVal Signatory As String)
+        Dim Ink As Control = Field(Pad, "PB")
+        WaitFor(Function() CType(Ink, PictureBox).Image IsNot Nothing)
+        Mouse(Ink, "OnMouseDown", 30, 30)
+        Mouse(Ink, "OnMouseMove", 90, 50)
+        Mouse(Ink, "OnMouseMove", 150, 30)
+        Mouse(Ink, "OnMouseUp", 150, 30)
+        SetText(Pad, "SignatoryTx", Signatory)
+        Press(Pad, "DoneCmd")
+    End Sub
+
+    ''' <summary>
+    ''' A transaction file of the device, read with the program's own record class; Nothing when
+    ''' there is none.
+    ''' </summary>
+    Public Shared Function Saved(Of T As {POD6.Helpers.SerialBase(Of T), New})(ByVal Name As String) As T
+        If Not File.Exists(AppDir & "Transactions/" & Name) Then Return Nothing
+        Return New T().Load(AppDir & "Transactions/" & Name)
+    End Function
+
+    Public Shared Sub Forget(ByVal Name As String)
+        If File.Exists(AppDir & "Transactions/" & Name) Then File.Delete(AppDir & "Transactions/" & Name)
+    End Sub
+
     ''' <summary>
     ''' Taps the menu item with that caption, dragging the menu first when the item is out of
     ''' sight, as a finger would.
@@ -200,7 +280,8 @@ Public Class Device
         If Menu Is Nothing Then Menu = OnUI(Function() MainMenu())
         Dim Slider As POD6.CanvasSlider = CType(Field(Menu, "Slider"), POD6.CanvasSlider)
         Dim Screen As Control = OnUI(Function() Slider.Controls(0))
-        Dim Item As POD6.MenuView.MenuItem = WaitFor(Function() Menu.Items.MenuItems.FirstOrDefault(Function(I) I.Text = Caption AndAlso I.HitRegion IsNot Nothing))
+        WaitFor(Function() Menu.Items.MenuItems.Any(Function(I) I.Text = Caption AndAlso I.HitRegion IsNot Nothing))
+        Dim Item As POD6.MenuView.MenuItem = OnUI(Function() Menu.Items.MenuItems.First(Function(I) I.Text = Caption))
         Dim X As Integer = Item.Dest.X + Item.Dest.Width \ 2
         Dim Middle As Integer = OnUI(Function() Screen.Height) \ 2
         Dim Y As Integer = Item.Dest.Y + Item.Dest.Height \ 2 + OnUI(Function() Slider.CurrentY)
@@ -215,8 +296,10 @@ Public Class Device
             Loop
             Y = Item.Dest.Y + Item.Dest.Height \ 2 + Last
         End If
-        Mouse(Screen, "OnMouseDown", X, Y)
-        Mouse(Screen, "OnMouseUp", X, Y)
+        Tap(Screen, X, Y)
+        ' The menu reports the choice from a 100 ms timer, after its highlight.
+        Thread.Sleep(400)
+        OnUI(Function() True)
     End Sub
 
     ''' <summary>
@@ -239,7 +322,8 @@ Public Class Device
         Dim Box As Form = WaitFor(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(F) F.GetType.Name = "MessageBoxForm"))
         Dim Message As String = OnUI(Function() CStr(Box.GetType.GetField("msgbox_text", Hidden).GetValue(Box)))
         Dim Choice As Button = OnUI(Function() CType(Box.GetType.GetField("buttons", Hidden).GetValue(Box), Button()).First(Function(B) B IsNot Nothing AndAlso B.Text.Replace("&", "") = Caption))
-        Post(Sub() Choice.PerformClick())
+        ' The box runs on the thread that asked, which may be a worker of the program's.
+        Box.BeginInvoke(New Action(AddressOf Choice.PerformClick))
         WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Contains(Box))
         Return Message
     End Function
@@ -249,7 +333,10 @@ Public Class Device
     ''' </summary>
     Public Shared Function Sync(ByVal Caption As String) As Control
         TapMenu(Caption)
-        Dim View As Control = Device.View("SyncDevice")
+        Return SyncEnd(View("SyncDevice"))
+    End Function
+
+    Public Shared Function SyncEnd(ByVal View As Control) As Control
         WaitFor(Function() Named(View, "StatusTx").Text = "Sync Completed" OrElse Named(View, "StatusTx").Text = "Sync Failed", 120)
         Return View
     End Function

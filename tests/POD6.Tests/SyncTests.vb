@@ -71,4 +71,47 @@ Public Class SyncTests
         Device.Press(Device.Sync("Quick Sync"), "DoneCmd")
     End Sub
 
+    <Fact>
+    Public Sub AutoSyncUploadsPendingWorkOnItsOwnAndThePendingCountFollows()
+        Device.Ready()
+        Dim Before As Integer = Backend.Received("Transactions/Collections").Length
+        File.WriteAllText(Device.AppDir & "Transactions/Collections.xml", "<Collections><Items /></Collections>")
+        POD6.Globals.Config.EnableAutoSync = True
+        Device.OnUI(Sub() POD6.AutoSync.StartAutoSync())
+        Try
+            Device.WaitFor(Function() Device.Status().Contains("Pending: 1"))
+            Device.WaitFor(Function() Backend.Received("Transactions/Collections").Length = Before + 1, 60)
+            Device.WaitFor(Function() Device.Status().Contains("Pending: 0"))
+            Assert.False(File.Exists(Device.AppDir & "Transactions/Collections.xml"))
+        Finally
+            POD6.AutoSync.StopAutoSync()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FullSyncDownloadsAndExtractsAnOfferedUpdate()
+        Device.Ready()
+        Dim Release As String = Path.Combine(Path.GetTempPath(), "pod6-release")
+        Directory.CreateDirectory(Release & "/lib")
+        File.WriteAllText(Release & "/readme.txt", "version 9.0")
+        File.WriteAllText(Release & "/lib/notes.txt", "notes")
+        Dim Archive As String = Path.Combine(Backend.Data, "update-9.0.zif")
+        Call New POD6.FileArchive(Archive).Add(Release & "/")
+        Dim Updates As String = "/Program Files/podupdates/"
+        Try
+            Device.TapMenu("Sync Device")
+            Dim View As Control = Device.View("SyncDevice")
+            Assert.Contains("Software Version 9.0 is available", Device.AnswerMsgBox("Yes"))
+            Device.SyncEnd(View)
+            Assert.Equal(New FileInfo(Archive).Length, New FileInfo(Updates & "update.zif").Length)
+            Assert.Equal("version 9.0", File.ReadAllText(Updates & "readme.txt"))
+            Assert.Equal("notes", File.ReadAllText(Updates & "lib/notes.txt"))
+            Device.Press(View, "DoneCmd")
+        Finally
+            File.Delete(Archive)
+            Directory.Delete(Release, True)
+            If Directory.Exists(Updates) Then Directory.Delete(Updates, True)
+        End Try
+    End Sub
+
 End Class
