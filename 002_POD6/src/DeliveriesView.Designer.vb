@@ -107,7 +107,9 @@ Partial Class DeliveriesView
         Me.Page1.Controls.Add(Me.LocationTx)
         Me.Page1.Controls.Add(Me.Label1)
         Me.Page1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Page1.Location = New System.Drawing.Point(0, 39)
         Me.Page1.Name = "Page1"
+        Me.Page1.Size = New System.Drawing.Size(231, 181)
         '
         'Label1
         '
@@ -147,7 +149,9 @@ Partial Class DeliveriesView
         Me.Page2.Controls.Add(Me.ItemsScanned)
         Me.Page2.Controls.Add(Me.BottomTx)
         Me.Page2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Page2.Location = New System.Drawing.Point(0, 39)
         Me.Page2.Name = "Page2"
+        Me.Page2.Size = New System.Drawing.Size(231, 181)
         Me.Page2.Visible = False
         '
         'LocTx
@@ -187,7 +191,7 @@ Partial Class DeliveriesView
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.ItemsScanned.Location = New System.Drawing.Point(7, 90)
         Me.ItemsScanned.Name = "ItemsScanned"
-        Me.ItemsScanned.Size = New System.Drawing.Size(217, 100)
+        Me.ItemsScanned.Size = New System.Drawing.Size(217, 62)
         Me.ItemsScanned.TabIndex = 10
         '
         'BottomTx

@@ -64,12 +64,28 @@ Public Class Device
     Public Shared Sub Ready(Optional ByVal User As String = "postman", Optional ByVal Password As String = "1234")
         Backend.Start()
         Start()
+        ClearLeftovers()
         If MenuCaptions().Contains("Back") Then TapMenu("Back")
         If Not File.Exists(AppDir & "elrolor.sql") Then Press(Sync("Sync Device"), "DoneCmd")
         If POD6.Globals.CurrentUser.Username <> User Then
             If MenuCaptions().Contains("Logout") Then Logout()
             Login(User, Password)
         End If
+    End Sub
+
+    ''' <summary>
+    ''' What a failed test left open (views, dialogs) is closed, so the next starts at the menu.
+    ''' </summary>
+    Private Shared Sub ClearLeftovers()
+        OnUI(Sub()
+                 For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType.Name = "MessageBoxForm").ToArray()
+                     Box.Close()
+                 Next
+                 Dim Base As Control = Named(Main, "Base")
+                 For Each Left As Control In Main.Controls.Cast(Of Control).Concat(Base.Controls.Cast(Of Control)).ToArray()
+                     If Left IsNot Base AndAlso Left.Name <> "Header" AndAlso Left.Name <> "MenuPane" AndAlso Left.GetType.Name <> "KeyBoardPanel" Then Left.Dispose()
+                 Next
+             End Sub)
     End Sub
 
     Private Shared Sub RunProgram()
@@ -87,6 +103,8 @@ Public Class Device
     ''' a dialog waiting for an answer. What it throws comes out of the next wait.
     ''' </summary>
     Public Shared Sub Post(ByVal Work As Action)
+        Settle()
+        Dim Before As Object() = OnUI(Function() Dialogs())
         Dim Finished As Boolean = False
         Main.BeginInvoke(New Action(Sub()
                                         Try
@@ -96,13 +114,47 @@ Public Class Device
                                         End Try
                                         Finished = True
                                     End Sub))
-        WaitFor(Function() Finished OrElse Asking())
+        WaitFor(Function() Finished OrElse Dialogs().Except(Before).Any())
     End Sub
     Private Shared Failure As Exception
 
-    Private Shared Function Asking() As Boolean
-        Return Find("MessageBoxController") IsNot Nothing OrElse Find("InputController") IsNot Nothing OrElse _
-               Find("SelectRcpt") IsNot Nothing OrElse Application.OpenForms.Cast(Of Form).Any(Function(F) F.GetType.Name = "MessageBoxForm")
+    ''' <summary>
+    ''' Waits until the program waits for the user, as a user waits to see the screen settle:
+    ''' the UI thread at its message loop or in a dialog's wait for an answer, not inside a
+    ''' handler or Init that pumps messages while it works.
+    ''' </summary>
+    Public Shared Sub Settle()
+        WaitFor(Function() WaitingForUser())
+    End Sub
+
+    Private Shared Function WaitingForUser() As Boolean
+        For Each Frame As StackFrame In New StackTrace().GetFrames()
+            Dim Method As MethodBase = Frame.GetMethod()
+            If Method Is Nothing OrElse Method.DeclaringType Is Nothing Then Continue For
+            Dim Owner As Type = Method.DeclaringType
+            If Owner.FullName.StartsWith("System.Windows.Forms.MessageBox") Then
+                Return Application.OpenForms.Cast(Of Form).Any(Function(F) F.GetType.Name = "MessageBoxForm")
+            End If
+            If Owner.Assembly Is GetType(POD6.MainFrm).Assembly Then
+                Return Owner.Name = "MyApplication" OrElse (Method.Name = "ShowDialog" AndAlso Owner.Name.EndsWith("Controller")) _
+                       OrElse Method.Name = "waitForSelection"
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The dialogs now waiting for an answer: the program's message and input boxes, its
+    ''' recipient picker and VB's MsgBox.
+    ''' </summary>
+    Private Shared Function Dialogs() As Object()
+        Dim Open As New List(Of Object)
+        For Each Name As String In {"MessageBoxController", "InputController", "SelectRcpt"}
+            Dim Box As Control = Find(Name)
+            If Box IsNot Nothing Then Open.Add(Box)
+        Next
+        Open.AddRange(Application.OpenForms.Cast(Of Form).Where(Function(F) F.GetType.Name = "MessageBoxForm"))
+        Return Open.ToArray()
     End Function
 
     ''' <summary>
@@ -154,9 +206,7 @@ Public Class Device
     ''' </summary>
     Public Shared Function View(ByVal TypeName As String) As Control
         Dim Found As Control = WaitFor(Function() Find(TypeName))
-        ' Views show themselves before their Init is through; a user looks before acting.
-        Thread.Sleep(300)
-        OnUI(Function() True)
+        Settle()
         Return Found
     End Function
 
@@ -241,7 +291,7 @@ Public Class Device
     End Sub
 
     Public Shared Sub TapGridRow(ByVal Grid As Control, ByVal Row As Integer)
-        Dim Cell As Rectangle = OnUI(Function() CType(Grid, DataGrid).GetCellBounds(Row, 0))
+        Dim Cell As Rectangle = OnUI(Function() CType(Grid, DataGrid).GetCellBounds(Row, 1))
         Tap(Grid, Cell.X + Cell.Width \ 2, Cell.Y + Cell.Height \ 2)
     End Sub
 
@@ -299,7 +349,7 @@ Public Class Device
         Tap(Screen, X, Y)
         ' The menu reports the choice from a 100 ms timer, after its highlight.
         Thread.Sleep(400)
-        OnUI(Function() True)
+        Settle()
     End Sub
 
     ''' <summary>
@@ -311,6 +361,7 @@ Public Class Device
         Dim Body As String = TextOf(Box, "BodyTx")
         Press(OnUI(Function() Named(Box, "Footer").Controls.Cast(Of Control).First(Function(B) B.Text.Split("$"c)(0) = Caption)))
         WaitFor(Function() Box.IsDisposed)
+        Settle()
         Return Body
     End Function
 
@@ -325,6 +376,7 @@ Public Class Device
         ' The box runs on the thread that asked, which may be a worker of the program's.
         Box.BeginInvoke(New Action(AddressOf Choice.PerformClick))
         WaitFor(Function() Not Application.OpenForms.Cast(Of Form).Contains(Box))
+        Settle()
         Return Message
     End Function
 
@@ -368,6 +420,7 @@ Public Class Device
         OnUI(Sub() Named(Box, "InputBase").Controls(0).Text = Text)
         Press(OnUI(Function() Named(Box, "Footer").Controls.Cast(Of Control).First(Function(B) B.Text.Split("$"c)(0) = Caption)))
         WaitFor(Function() Box.IsDisposed)
+        Settle()
     End Sub
 #End Region
 End Class

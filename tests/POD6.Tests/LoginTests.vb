@@ -19,7 +19,7 @@ Public Class LoginTests
         Assert.Equal("Invalid username or password", Device.Answer("OK"))
         Device.Enter(Login, "PasswordTx", "1234")
         Device.WaitFor(Function() Login.IsDisposed)
-        Assert.Contains("[postman]", Device.Status())
+        Device.WaitFor(Function() Device.Status().Contains("[postman]"))
         Assert.Contains("Deliveries", Device.MenuCaptions())
 
         Device.TapMenu("Logout")

@@ -11,6 +11,7 @@ Public Class SyncTests
         Device.Ready()
         Device.Logout()
         Device.Wipe()
+        Dim Before As Integer = Backend.Received("Transactions/Transfers").Length
         File.WriteAllText(Device.AppDir & "Transactions/Transfers.xml", "<Transfers><Items /></Transfers>")
         File.WriteAllBytes(Device.AppDir & "Attachments/1.sig.jpg", New Byte() {1, 2, 3})
         Dim Shipped As String = File.ReadAllText(Profile)
@@ -23,7 +24,7 @@ Public Class SyncTests
             Saved.Load(Device.ConfigFile)
             Assert.Equal(7, Saved.SelectNodes("/Configuration/Locations/Location").Count)
             Assert.Equal("Post Room", Saved.SelectSingleNode("/Configuration/tblSystem/GroupName").InnerText)
-            Assert.Single(Backend.Received("Transactions/Transfers"))
+            Assert.Equal(Before + 1, Backend.Received("Transactions/Transfers").Length)
             Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Path.Combine(Backend.CustomerData, "Attachments/1.sig.jpg")))
             Assert.Empty(Directory.GetFiles(Device.AppDir & "Transactions"))
             Assert.Empty(Directory.GetFiles(Device.AppDir & "Attachments"))
