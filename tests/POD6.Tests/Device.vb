@@ -22,15 +22,17 @@ Public Class Device
     ''' <summary>
     ''' Starts the program once per test run on a device with no data and no one logged in. The
     ''' settings file points it at the back end on this machine; auto sync is off unless a test
-    ''' starts it.
+    ''' starts it. Not Fresh keeps the device as it is.
     ''' </summary>
-    Public Shared Sub Start()
+    Public Shared Sub Start(Optional ByVal Fresh As Boolean = True)
         If Main IsNot Nothing Then Exit Sub
-        For Each Folder As String In {"Transactions", "Attachments"}
-            If Directory.Exists(AppDir & Folder) Then Directory.Delete(AppDir & Folder, True)
-        Next
-        Wipe()
-        File.WriteAllText(AppDir & "Config.txt", Backend.Customer)
+        If Fresh Then
+            For Each Folder As String In {"Transactions", "Attachments"}
+                If Directory.Exists(AppDir & Folder) Then Directory.Delete(AppDir & Folder, True)
+            Next
+            Wipe()
+            File.WriteAllText(AppDir & "Config.txt", Backend.Customer)
+        End If
 
         Dim UI As New Thread(AddressOf RunProgram)
         UI.SetApartmentState(ApartmentState.STA)
