@@ -24,7 +24,9 @@ Public Class MainFrm
             Catch ex As Exception
                 MsgBox("Software Update Failed: " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
             End Try
-            Process.Start("\program files\pod6\pod6.exe", "")
+            ' Named as the build names it, and with the platform's separator: Mono tells case apart
+            ' and starts a program named with backslashes from the wrong folder.
+            Process.Start(Replace("\program files\pod6\POD6.exe", "\", IO.Path.DirectorySeparatorChar), "")
             Process.GetCurrentProcess.Kill()
         Else
             Try

@@ -49,7 +49,9 @@ Public Class SyncDevice
                     Dim Zif As New FileArchive(Paths.UpdateZifPath, PI)
                     Zif.Extract(Paths.UpdateZifDir)
 
-                    Process.Start(Paths.UpdateZifExe, VersionID)
+                    ' With the platform's separator: Mono starts a program named with backslashes
+                    ' from the wrong folder, where it finds neither itself nor its libraries.
+                    Process.Start(Replace(Paths.UpdateZifExe, "\", IO.Path.DirectorySeparatorChar), VersionID)
                     Process.GetCurrentProcess.Kill()
                     WriteLog("Restarting ElroLor..")
                 Catch ex As Exception
