@@ -1,9 +1,9 @@
-Imports System.Drawing.Imaging
-Imports System.Xml
-
 ' Stand-ins for Windows Mobile's Microsoft.WindowsMobile.Configuration (device provisioning) and
 ' Microsoft.WindowsMobile.Forms (the camera capture dialog). Nothing here provisions a device; the
 ' capture dialog has no camera and saves a blank JPEG as its photo.
+Imports System.Drawing.Imaging
+Imports System.Xml
+
 Namespace Microsoft.WindowsMobile.Configuration
     Public Class ConfigurationManager
         Public Shared Function ProcessConfiguration(ByVal ConfigDoc As XmlDocument, ByVal Metadata As Boolean) As XmlDocument

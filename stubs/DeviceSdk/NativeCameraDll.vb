@@ -1,7 +1,7 @@
-Imports System.Drawing.Imaging
-
 ' Stand-in for the device's native camera library (NativeCameraDll). There is no camera here:
 ' the preview stays blank and a still capture writes a blank JPEG to the path it is given.
+Imports System.Drawing.Imaging
+
 Namespace NativeCameraDll.Camera
     Public Enum CaptureType
         Still = 2

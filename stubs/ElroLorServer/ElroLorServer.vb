@@ -1,10 +1,3 @@
-Imports System.Data.SQLite
-Imports System.IO
-Imports System.Net
-Imports System.Security
-Imports System.Text
-Imports System.Xml
-
 ' Stand-in for the ElroLor back end the handheld syncs with: the SOAP 1.1 service at service.asmx
 ' and the database download at default.aspx. The real one cannot be had, so this small server
 ' does the same work on this machine, for the calls the program makes. Each customer (a device's
@@ -13,6 +6,13 @@ Imports System.Xml
 ' placed in the data folder as update-<version>.zif is offered to every device as its update.
 '
 ' Usage: ElroLorServer <address> <port> <data folder>
+Imports System.Data.SQLite
+Imports System.IO
+Imports System.Net
+Imports System.Security
+Imports System.Text
+Imports System.Xml
+
 Module ElroLorServer
 
     Private Const ServiceNamespace As String = "http://elrolor.example/ElroLor/"
