@@ -1,7 +1,6 @@
 ' Stand-ins for Windows Mobile's Microsoft.WindowsMobile.Configuration (device provisioning) and
 ' Microsoft.WindowsMobile.Forms (the camera capture dialog). Nothing here provisions a device; the
 ' capture dialog has no camera and saves a blank JPEG as its photo.
-Imports System.Drawing.Imaging
 Imports System.Xml
 
 Namespace Microsoft.WindowsMobile.Configuration
@@ -28,10 +27,7 @@ Namespace Microsoft.WindowsMobile.Forms
 
         Public Function ShowDialog() As DialogResult
             FileName = IO.Path.Combine(InitialDirectory, DateTime.Now.Ticks & ".jpg")
-            Using Photo As New Bitmap(640, 480), Target As IO.FileStream = IO.File.Create(FileName)
-                Graphics.FromImage(Photo).Clear(Color.White)
-                Photo.Save(Target, ImageFormat.Jpeg)
-            End Using
+            Call New Global.NativeCameraDll.Camera.Camera().stillImage(FileName)
             Return DialogResult.OK
         End Function
 
