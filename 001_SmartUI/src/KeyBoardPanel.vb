@@ -87,6 +87,7 @@ Friend Class KeyBoardPanel
                 If I = Rows(R).Length - 1 Then KeyWidth = Width - X
                 Key.SetBounds(X, R * KeyHeight, KeyWidth, KeyHeight)
                 X += KeyWidth
+                AddHandler Key.MouseDown, AddressOf Key_MouseDown
                 AddHandler Key.Click, AddressOf Key_Click
                 Controls.Add(Key)
             Next
@@ -114,6 +115,14 @@ Friend Class KeyBoardPanel
         If Token.Length = 1 AndAlso Caps Then Return Token.ToUpper()
         Return Token
     End Function
+
+    ''' <summary>
+    ''' Mono raises Click while the key still holds the mouse, so a dialog opened from the Click
+    ''' (Enter submitting a form) would get no taps: the key does not hold it.
+    ''' </summary>
+    Private Sub Key_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        CType(sender, Control).Capture = False
+    End Sub
 
     Private Sub Key_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim Token As String = CStr(CType(sender, Label).Tag)

@@ -18,6 +18,9 @@ Public Class AutoSync
                 If Len(Globals.Config.proxy) > 0 Then
                    
                     Try
+                        If Not Globals.Config.ProxyDock OrElse DeviceConfiguration.isDocked Then
+                            wService.Proxy = New System.Net.WebProxy(Globals.Config.proxy, Globals.Config.proxyPort)
+                        End If
                     Catch ex As Exception
                     End Try
                 End If

@@ -408,6 +408,11 @@ Public Class IncomingView
         CurrentRowIndex = Grid.CurrentRowIndex
     End Sub
 
+    Private Sub Grid_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Grid.MouseUp
+        ' A tap on the current row changes no cell, yet chooses that row.
+        If Grid.HitTest(e.X, e.Y).Type = DataGrid.HitTestType.Cell Then Grid_CurrentCellChanged(sender, e)
+    End Sub
+
     Private Sub CourierTx_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CourierTx.SelectedIndexChanged
         If CourierTx.SelectedIndex > -1 Then
             CourierPB.Image = My.Resources.greenlight

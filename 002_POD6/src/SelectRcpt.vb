@@ -33,7 +33,9 @@ Public Class SelectRcpt
 
 
             NewRecipients = IncomingView.NewRecipients
-            Grid.DataSource = NewRecipients
+            ' Incoming may have left a RowFilter on the shared table: a copy of the rows shown keeps
+            ' grid row indexes equal to table row indexes, as Search does.
+            Grid.DataSource = NewRecipients.DefaultView.ToTable()
             Windows.Forms.Cursor.Current = Cursors.Default
             System.Windows.Forms.Cursor.Hide()
             Return True
@@ -75,6 +77,11 @@ Public Class SelectRcpt
     Private Sub Grid_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Grid.CurrentCellChanged
         Grid.Select(Grid.CurrentRowIndex)
         CurrentRowIndex = Grid.CurrentRowIndex
+    End Sub
+
+    Private Sub Grid_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Grid.MouseUp
+        ' A tap on the current row changes no cell, yet chooses that row.
+        If Grid.HitTest(e.X, e.Y).Type = DataGrid.HitTestType.Cell Then Grid_CurrentCellChanged(sender, e)
     End Sub
 
 End Class

@@ -20,6 +20,10 @@ Public Module ServiceModule
 
         If Len(Globals.Config.proxy) > 0 Then
             Try
+                ' With ProxyDock the proxy is only reached from the cradle.
+                If Not Globals.Config.ProxyDock OrElse DeviceConfiguration.isDocked Then
+                    wService.Proxy = New System.Net.WebProxy(Globals.Config.proxy, Globals.Config.proxyPort)
+                End If
             Catch ex As Exception
 
             End Try

@@ -38,9 +38,9 @@ Public Class Backend
             For Each F As String In Directory.GetFiles(Sample)
                 File.Copy(F, Path.Combine(CustomerData, Path.GetFileName(F)))
             Next
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() [Stop]()
         End If
-        Dim Start As New ProcessStartInfo("mono", """" & Device.AppDir & "ElroLorServer.exe"" 127.0.0.1 " & Port & " """ & Data & """")
+        ' Answering for any host name, it also serves what reaches it as the device's proxy.
+        Dim Start As New ProcessStartInfo("mono", """" & Device.AppDir & "ElroLorServer.exe"" * " & Port & " """ & Data & """")
         Start.UseShellExecute = False
         Start.RedirectStandardOutput = True
         Server = Process.Start(Start)

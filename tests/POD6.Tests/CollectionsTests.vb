@@ -1,4 +1,3 @@
-Imports System.IO
 Imports POD6.Core.Elements
 
 <Collection("Device")>
@@ -50,7 +49,7 @@ Public Class CollectionsTests
         Assert.Equal("CC1;", Item.Barcodes)
         Assert.Equal("Next Day;", Item.ServiceLevels)
         Assert.Equal("Amy Lee", Item.SignatureInital)
-        Assert.True(File.Exists(Device.AppDir & "Attachments/" & Item.Signature))
+        Assert.True(Device.Inked(Device.AppDir & "Attachments/" & Item.Signature))
     End Sub
 
 End Class

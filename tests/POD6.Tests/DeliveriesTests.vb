@@ -1,4 +1,3 @@
-Imports System.IO
 Imports POD6.Core.Elements
 
 <Collection("Device")>
@@ -59,7 +58,7 @@ Public Class DeliveriesTests
         Dim Item As Deliveries.Delivery = Device.Saved(Of Deliveries)("Deliveries.xml").Items.Single()
         Assert.Equal("3", Item.LocationID)
         Assert.Equal("Jane Smith", Item.Signatory)
-        Assert.True(File.Exists(Device.AppDir & "Attachments/" & Item.SignatureFileName))
+        Assert.True(Device.Inked(Device.AppDir & "Attachments/" & Item.SignatureFileName))
     End Sub
 
     <Fact>
@@ -83,6 +82,31 @@ Public Class DeliveriesTests
         Dim Item As Deliveries.Delivery = Device.Saved(Of Deliveries)("Deliveries.xml").Items.Single()
         Assert.Equal(New Object() {"NEW1"}, Item.Barcodes.ToArray())
         Assert.Equal(New Object() {2}, Item.RcptIDs.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ThePickerAfterAnIncomingSearchRecordsTheTappedRecipientEvenOnItsFirstRow()
+        Device.Ready()
+        Device.TapMenu("Incoming")
+        Dim Incoming As Control = Device.View("IncomingView")
+        Device.WaitFor(Function() CType(Device.Named(Incoming, "Grid"), DataGrid).DataSource IsNot Nothing)
+        Device.Enter(Incoming, "SearchTx", "Jane Lee")
+        Device.Press(Incoming, "CancelCmd")
+        Dim View As Control = OpenDeliveries()
+        Device.Enter(View, "LocationTx", "LOC5")
+        ' The picker lists Smith Jane (1) and Lee Amy (3), the rows Incoming's search left.
+        For Each Row As Integer In {1, 0}
+            Device.Enter(View, "ScanTx", "NEW" & Row)
+            Dim Picker As Control = Device.View("SelectRcpt")
+            Device.TapGridRow(Device.Field(Picker, "Grid"), Row)
+            Device.Press(Picker, "NextCmd")
+            Device.WaitFor(Function() Picker.IsDisposed)
+        Next
+        Device.Press(View, "DoneCmd")
+        Device.Answer("No")
+        Device.Answer("Finish")
+
+        Assert.Equal(New Object() {3, 1}, Device.Saved(Of Deliveries)("Deliveries.xml").Items.Single().RcptIDs.ToArray())
     End Sub
 
 End Class

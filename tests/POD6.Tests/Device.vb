@@ -43,7 +43,8 @@ Public Class Device
             If Date.Now > Until Then Throw New TimeoutException("POD6 did not start")
             Thread.Sleep(200)
             For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If TypeOf F Is POD6.MainFrm AndAlso F.IsHandleCreated Then Main = F
+                ' Under Mono, Invoke runs on the caller's thread until the form's thread owns it.
+                If TypeOf F Is POD6.MainFrm AndAlso F.IsHandleCreated AndAlso F.InvokeRequired Then Main = F
             Next
         Loop
         WaitFor(Function() MainMenu().Items.MenuItems.Count > 0)
@@ -68,7 +69,8 @@ Public Class Device
         Start()
         ClearLeftovers()
         If MenuCaptions().Contains("Back") Then TapMenu("Back")
-        If Not File.Exists(AppDir & "elrolor.sql") Then Press(Sync("Sync Device"), "DoneCmd")
+        ' A start without data leaves an empty database behind.
+        If Not File.Exists(AppDir & "elrolor.sql") OrElse New FileInfo(AppDir & "elrolor.sql").Length = 0 Then Press(Sync("Sync Device"), "DoneCmd")
         If POD6.Globals.CurrentUser.Username <> User Then
             If MenuCaptions().Contains("Logout") Then Logout()
             Login(User, Password)
@@ -89,6 +91,17 @@ Public Class Device
                  Next
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Starts the program in a driver process of its own (tests/ExitDriver) for a job that ends
+    ''' its process or begins with its start; what it says comes on its standard output.
+    ''' </summary>
+    Public Shared Function Drive(ByVal Job As String) As Process
+        Dim Start As New ProcessStartInfo("mono", """" & AppDir & "ExitDriver.exe"" " & Job)
+        Start.UseShellExecute = False
+        Start.RedirectStandardOutput = True
+        Return Process.Start(Start)
+    End Function
 
     Private Shared Sub RunProgram()
         Dim Start As Type = GetType(POD6.MainFrm).Assembly.GetType("POD6.My.MyApplication")
@@ -293,8 +306,8 @@ Public Class Device
     End Sub
 
     Public Shared Sub TapGridRow(ByVal Grid As Control, ByVal Row As Integer)
-        Dim Cell As Rectangle = OnUI(Function() CType(Grid, DataGrid).GetCellBounds(Row, 1))
-        Tap(Grid, Cell.X + Cell.Width \ 2, Cell.Y + Cell.Height \ 2)
+        Dim Cell As Rectangle = OnUI(Function() CType(Grid, DataGrid).GetCellBounds(Row, 0))
+        Click(Grid, Cell.X + Cell.Width \ 2, Cell.Y + Cell.Height \ 2)
     End Sub
 
     ''' <summary>
@@ -310,6 +323,15 @@ Public Class Device
         SetText(Pad, "SignatoryTx", Signatory)
         Press(Pad, "DoneCmd")
     End Sub
+
+    ''' <summary>
+    ''' Whether a saved signature shows Sign's ink, the pen's red, along the stroke it drew.
+    ''' </summary>
+    Public Shared Function Inked(ByVal Signature As String) As Boolean
+        Using Image As New Bitmap(New MemoryStream(File.ReadAllBytes(Signature)))
+            Return {105, 120, 135}.All(Function(X) Image.GetPixel(X, 50 - (X - 90) \ 3).R - Image.GetPixel(X, 50 - (X - 90) \ 3).G > 60)
+        End Using
+    End Function
 
     ''' <summary>
     ''' A transaction file of the device, read with the program's own record class; Nothing when
@@ -413,6 +435,34 @@ Public Class Device
     Public Shared Function Status() As String
         Return TextOf(Main, "StatusTx")
     End Function
+
+    ''' <summary>
+    ''' Waits for a window of another process with that title and presses Enter in it, as a user
+    ''' answers a message box with OK.
+    ''' </summary>
+    Public Shared Sub AnswerWindow(ByVal Title As String)
+        Xdotool("search --sync --name ""^" & Title & "$"" windowfocus --sync key Return")
+    End Sub
+
+    ''' <summary>
+    ''' A tap of the X server's own pointer in the control, in its middle unless told, as the
+    ''' user's pen lands: through the program's message loop, with the mouse capture that a press
+    ''' takes. The control's own X window places it, as Mono's screen positions allow for a window
+    ''' frame that no window manager draws here.
+    ''' </summary>
+    Public Shared Sub Click(ByVal Target As Control, Optional ByVal X As Integer = -1, Optional ByVal Y As Integer = -1)
+        Settle()
+        Dim Window As String = OnUI(Function() Target.Handle.ToInt64() & " " & If(X < 0, Target.Width \ 2, X) & " " & If(Y < 0, Target.Height \ 2, Y))
+        Xdotool("mousemove --window " & Window & " click 1")
+        ' The next tap at the same spot of another key would otherwise make a double click.
+        Thread.Sleep(SystemInformation.DoubleClickTime)
+    End Sub
+
+    Private Shared Sub Xdotool(ByVal Args As String)
+        Dim Start As New ProcessStartInfo("xdotool", Args)
+        Start.UseShellExecute = False
+        If Not Process.Start(Start).WaitForExit(60000) Then Throw New TimeoutException("xdotool " & Args)
+    End Sub
 
     ''' <summary>
     ''' The same for the program's input box: the text goes into its field first.

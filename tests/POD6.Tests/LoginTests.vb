@@ -30,6 +30,32 @@ Public Class LoginTests
     End Sub
 
     <Fact>
+    Public Sub TheOnScreenEnterLeavesAWrongPasswordsMessageClosableAndLogsInWithTheRightOne()
+        Device.Ready()
+        Device.Logout()
+        Device.TapMenu("Login")
+        Device.Press(Device.View("SelectUserView"), "CancelCmd")
+        Dim Login As Control = Device.View("UserLogin")
+        Device.SetText(Login, "UsernameTx", "postman")
+        Dim Password As Control = Device.Field(Login, "PasswordTx")
+        Device.Click(Device.OnUI(Function() Password.Controls.OfType(Of Label).First()))
+        ' The first keyboard of a process passes the registration gate's countdown first.
+        Dim Keys As Control = Device.WaitFor(Function() Device.Find("KeyBoardPanel"))
+        Dim Type As Action(Of String()) = Sub(Tokens) Array.ForEach(Tokens, Sub(Typed) Device.Click(Device.OnUI(Function() Keys.Controls.Cast(Of Control).First(Function(K) CStr(K.Tag) = Typed))))
+        Type({"9", "Enter"})
+        Dim Box As Control = Device.WaitFor(Function() Device.Find("MessageBoxController"))
+        Assert.Equal("Invalid username or password", Device.TextOf(Box, "BodyTx"))
+        Device.Click(Device.OnUI(Function() Device.Named(Box, "Footer").Controls(0)))
+        Device.WaitFor(Function() Box.IsDisposed)
+
+        ' The keyboard follows the field the user taps.
+        Device.Click(Device.OnUI(Function() Password.Controls.OfType(Of System.Windows.Forms.TextBox).First()))
+        Type({"1", "2", "3", "4", "Enter"})
+        Device.WaitFor(Function() Login.IsDisposed)
+        Assert.Contains("Logout", Device.MenuCaptions())
+    End Sub
+
+    <Fact>
     Public Sub SettingsAskTheExitPasswordThenSaveTheCustomerAndOptions()
         Device.Ready()
         Device.Logout()
@@ -50,7 +76,29 @@ Public Class LoginTests
         Assert.Equal(Backend.Customer, File.ReadAllText(Device.AppDir & "Config.txt"))
     End Sub
 
-    Private Sub ChangeSettings(ByVal Customer As String, ByVal Proxy As String, ByVal Port As String, ByVal Incoming As Boolean)
+    <Fact>
+    Public Sub QuickSyncGoesThroughTheProxyUnlessItIsOnlyForTheCradle()
+        Device.Ready()
+        Device.Logout()
+        Dim Settings As String = File.ReadAllText(Device.ConfigFile)
+        ' A back end named by a host that only the proxy, the back end itself, reaches.
+        File.WriteAllText(Device.ConfigFile, Settings.Replace("127.0.0.1", "elrolor.invalid"))
+        Try
+            ChangeSettings(Backend.Customer, "127.0.0.1", CStr(Backend.Port), True, False)
+            Dim View As Control = Device.Sync("Quick Sync")
+            Assert.Equal("Sync Completed", Device.TextOf(View, "StatusTx"))
+            Device.Press(View, "DoneCmd")
+
+            ChangeSettings(Backend.Customer, "127.0.0.1", CStr(Backend.Port), True, True)
+            View = Device.Sync("Quick Sync")
+            Assert.Equal("Sync Failed", Device.TextOf(View, "StatusTx"))
+            Device.Press(View, "CancelCmd")
+        Finally
+            File.WriteAllText(Device.ConfigFile, Settings)
+        End Try
+    End Sub
+
+    Private Sub ChangeSettings(ByVal Customer As String, ByVal Proxy As String, ByVal Port As String, ByVal Incoming As Boolean, Optional ByVal OnlyDocked As Boolean = True)
         Device.TapMenu("Settings")
         Device.AnswerInput(POD6.Globals.Config.ExitPassword)
         Dim Page As Control = Device.View("SettingsPage")
@@ -58,6 +106,7 @@ Public Class LoginTests
         Device.SetText(Page, "ProxyTx", Proxy)
         Device.SetText(Page, "ProxyPort", Port)
         Device.OnUI(Sub() CType(Device.Named(Page, "CheckBox1"), CheckBox).Checked = Incoming)
+        Device.OnUI(Sub() CType(Device.Named(Page, "ProxyDock"), CheckBox).Checked = OnlyDocked)
         Device.Press(Page, "DoneCmd")
         Device.WaitFor(Function() Page.IsDisposed)
     End Sub

@@ -17,6 +17,19 @@ Public Class StartTests
 
 End Class
 
+''' <summary>
+''' The device's tests run one at a time; the back end stops when they are through, and its
+''' copy of the data goes.
+''' </summary>
 <CollectionDefinition("Device", DisableParallelization:=True)>
 Public Class DeviceCollection
+    Implements ICollectionFixture(Of StopBackend)
+End Class
+
+Public Class StopBackend
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Backend.Stop()
+        If IO.Directory.Exists(Backend.Data) Then IO.Directory.Delete(Backend.Data, True)
+    End Sub
 End Class

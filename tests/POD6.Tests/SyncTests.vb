@@ -73,45 +73,47 @@ Public Class SyncTests
     End Sub
 
     <Fact>
-    Public Sub AutoSyncUploadsPendingWorkOnItsOwnAndThePendingCountFollows()
+    Public Sub AutoSyncStartsWithTheProgramAndUploadsPendingWorkOnItsOwn()
         Device.Ready()
         Dim Before As Integer = Backend.Received("Transactions/Collections").Length
+        Dim Settings As String = File.ReadAllText(Device.ConfigFile)
+        File.WriteAllText(Device.ConfigFile, Settings.Replace("<EnableAutoSync>false<", "<EnableAutoSync>true<"))
         File.WriteAllText(Device.AppDir & "Transactions/Collections.xml", "<Collections><Items /></Collections>")
-        POD6.Globals.Config.EnableAutoSync = True
-        Device.OnUI(Sub() POD6.AutoSync.StartAutoSync())
         Try
-            Device.WaitFor(Function() Device.Status().Contains("Pending: 1"))
-            Device.WaitFor(Function() Backend.Received("Transactions/Collections").Length = Before + 1, 60)
-            Device.WaitFor(Function() Device.Status().Contains("Pending: 0"))
-            Assert.False(File.Exists(Device.AppDir & "Transactions/Collections.xml"))
+            Assert.Equal("Pending: 1" & vbLf & "Pending: 0" & vbLf, Device.Drive("autosync").StandardOutput.ReadToEnd())
         Finally
-            POD6.AutoSync.StopAutoSync()
+            File.WriteAllText(Device.ConfigFile, Settings)
         End Try
+        Assert.Equal(Before + 1, Backend.Received("Transactions/Collections").Length)
+        Assert.False(File.Exists(Device.AppDir & "Transactions/Collections.xml"))
     End Sub
 
     <Fact>
-    Public Sub FullSyncDownloadsAndExtractsAnOfferedUpdate()
+    Public Sub AnOfferedUpdateInstallsOverTheProgramAndStartsIt()
         Device.Ready()
-        Dim Release As String = Path.Combine(Path.GetTempPath(), "pod6-release")
-        Directory.CreateDirectory(Release & "/lib")
-        File.WriteAllText(Release & "/readme.txt", "version 9.0")
-        File.WriteAllText(Release & "/lib/notes.txt", "notes")
+        Dim Release As String = Path.Combine(Path.GetTempPath(), "pod6-release/")
+        Directory.CreateDirectory(Release)
+        For Each Built As String In Directory.GetFiles(Device.AppDir).Where(Function(F) {".exe", ".dll", ".config"}.Contains(Path.GetExtension(F)))
+            File.Copy(Built, Release & Path.GetFileName(Built), True)
+        Next
         Dim Archive As String = Path.Combine(Backend.Data, "update-9.0.zif")
-        Call New POD6.FileArchive(Archive).Add(Release & "/")
-        Dim Updates As String = "/Program Files/podupdates/"
+        Call New POD6.FileArchive(Archive).Add(Release)
+        Directory.Delete(Release, True)
+        Dim Installed As String = "/program files/pod6/POD6.exe"
         Try
-            Device.TapMenu("Sync Device")
-            Dim View As Control = Device.View("SyncDevice")
-            Assert.Contains("Software Version 9.0 is available", Device.AnswerMsgBox("Yes"))
-            Device.SyncEnd(View)
-            Assert.Equal(New FileInfo(Archive).Length, New FileInfo(Updates & "update.zif").Length)
-            Assert.Equal("version 9.0", File.ReadAllText(Updates & "readme.txt"))
-            Assert.Equal("notes", File.ReadAllText(Updates & "lib/notes.txt"))
-            Device.Press(View, "DoneCmd")
+            Device.Drive("update")
+            ' The update copy's message box ("Software Updated") waits for OK; then it starts the
+            ' program it installed, whose start, as every normal start, removes the update folder.
+            Device.AnswerWindow("POD6")
+            Device.WaitFor(Function() Not Directory.Exists("/Program Files/podupdates"), 60)
+            Dim Program As Process = Process.GetProcesses().FirstOrDefault(Function(P) File.Exists("/proc/" & P.Id & "/cmdline") AndAlso File.ReadAllText("/proc/" & P.Id & "/cmdline").Contains(Installed))
+            Assert.NotNull(Program)
+            Program.Kill()
+            Assert.Equal(File.ReadAllBytes(Device.AppDir & "POD6.exe"), File.ReadAllBytes(Installed))
         Finally
             File.Delete(Archive)
-            Directory.Delete(Release, True)
-            If Directory.Exists(Updates) Then Directory.Delete(Updates, True)
+            ' Beside /Program Files, the install folder would make the device's own paths ambiguous.
+            If Directory.GetDirectories("/").Contains("/program files") Then Directory.Delete("/program files", True)
         End Try
     End Sub
 

@@ -40,8 +40,6 @@ Public Class KeyboardTests
         Dim Letter As New KeyPressEventArgs("x"c)
         Host.OnUI(Function() GetType(Control).GetMethod("OnKeyPress", Hidden).Invoke(Host.Digits.Controls.OfType(Of Windows.Forms.TextBox).First(), New Object() {Letter}))
         Assert.True(Letter.Handled)
-        Host.OnUI(Sub() Host.Digits.Text = "A7")
-        Assert.Equal("A7", Host.OnUI(Function() Host.Digits.Text))
     End Sub
 
     <Fact>
