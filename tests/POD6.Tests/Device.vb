@@ -40,7 +40,7 @@ Public Class Device
         UI.Start()
         Dim Until As Date = Date.Now.AddSeconds(60)
         Do While Main Is Nothing
-            If Date.Now > Until Then Throw New TimeoutException("POD6 did not start")
+            If Date.Now > Until OrElse Not UI.IsAlive Then Throw New TimeoutException("POD6 did not start: " & Convert.ToString(Failure))
             Thread.Sleep(200)
             For Each F As Form In Application.OpenForms.Cast(Of Form).ToArray()
                 ' Under Mono, Invoke runs on the caller's thread until the form's thread owns it.
@@ -105,7 +105,11 @@ Public Class Device
 
     Private Shared Sub RunProgram()
         Dim Start As Type = GetType(POD6.MainFrm).Assembly.GetType("POD6.My.MyApplication")
-        Start.GetMethod("Main", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, New Object() {New String() {}})
+        Try
+            Start.GetMethod("Main", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Invoke(Nothing, New Object() {New String() {}})
+        Catch ex As Exception
+            Failure = ex
+        End Try
     End Sub
 
 #Region "Message loop"
