@@ -14,19 +14,24 @@ Public Class Host
     Public Shared Sub Start()
         If Form IsNot Nothing Then Exit Sub
         Dim Shown As New ManualResetEvent(False)
+        Dim Failure As Exception = Nothing
         Dim UI As New Thread(Sub()
-                                 Form = New Form With {.ClientSize = New Size(240, 294)}
-                                 Field = New SmartUI.KeyBoardEntry With {.Bounds = New Rectangle(10, 10, 200, 24)}
-                                 Digits = New SmartUI.KeyBoardEntry With {.Bounds = New Rectangle(10, 50, 200, 24), .NumericOnly = True}
-                                 Form.Controls.Add(Field)
-                                 Form.Controls.Add(Digits)
-                                 AddHandler Form.Shown, Sub() Shown.Set()
-                                 Application.Run(Form)
+                                 Try
+                                     Form = New Form With {.ClientSize = New Size(240, 294)}
+                                     Field = New SmartUI.KeyBoardEntry With {.Bounds = New Rectangle(10, 10, 200, 24)}
+                                     Digits = New SmartUI.KeyBoardEntry With {.Bounds = New Rectangle(10, 50, 200, 24), .NumericOnly = True}
+                                     Form.Controls.Add(Field)
+                                     Form.Controls.Add(Digits)
+                                     AddHandler Form.Shown, Sub() Shown.Set()
+                                     Application.Run(Form)
+                                 Catch ex As Exception
+                                     Failure = ex
+                                 End Try
                              End Sub)
         UI.SetApartmentState(ApartmentState.STA)
         UI.IsBackground = True
         UI.Start()
-        Shown.WaitOne()
+        If Not Shown.WaitOne(60000) Then Throw New TimeoutException("The form was not shown: " & Convert.ToString(Failure))
     End Sub
 
     Public Shared Function OnUI(Of T)(ByVal Work As Func(Of T)) As T
