@@ -333,7 +333,7 @@ Public Class Device
     ''' </summary>
     Public Shared Function Inked(ByVal Signature As String) As Boolean
         Using Image As New Bitmap(New MemoryStream(File.ReadAllBytes(Signature)))
-            Return {105, 120, 135}.All(Function(X) Image.GetPixel(X, 50 - (X - 90) \ 3).R - Image.GetPixel(X, 50 - (X - 90) \ 3).G > 60)
+            Return {105, 120, 135}.Select(Function(X) Image.GetPixel(X, 50 - (X - 90) \ 3)).All(Function(Ink) Ink.R - Ink.G > 60)
         End Using
     End Function
 
