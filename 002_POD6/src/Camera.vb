@@ -44,7 +44,7 @@ Public Class Camera
         Try
             NativeCam = New NativeCameraDll.Camera.Camera
             NativeCam.CapType = CType(2, CaptureType)
-            If NativeCam.getMediaTypes.Count >= 1 Then
+            If NativeCam.getMediaTypes.Count > 1 Then
                 NativeCam.setMediaType(1)
             ElseIf NativeCam.getMediaTypes.Count > 0 Then
                 NativeCam.setMediaType(0)
@@ -94,11 +94,13 @@ Public Class Camera
         End Try
     End Sub
 
+    Private FlashOn As Boolean
     Property Flash() As Boolean
         Get
-            Return False
+            Return FlashOn
         End Get
         Set(ByVal value As Boolean)
+            FlashOn = value
             If IsNothing(NativeCam) Then Exit Property
             If IsNothing(Owner) Then Exit Property
             Try

@@ -168,8 +168,9 @@ Partial Public Class CameraController
             Application.DoEvents()
             If Images.Count = 0 Then
                 ' Answering No skips the event and drops to the label below, showing the empty
-                ' review screen instead.
+                ' review screen instead; the camera stops until Take Again starts it.
                 If MsgBox(Me.TopLevelControl, "No photos where taken do you wish to Proceed?", "", {"Yes", "No"}, Nothing) = "No" Then
+                    Cam.StopCamera()
                     GoTo SecondInstance
                 Else
                     'save/raise event
@@ -447,6 +448,7 @@ PhotoDone:
     Private Sub Colour_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim c As Panel = sender
         ' A colour pick replaces the pen but keeps the current BrushSize.
+        CurrentPen.Dispose()
         CurrentPen = New Pen(c.BackColor, BrushSize)
     End Sub
 
@@ -556,7 +558,9 @@ PhotoDone:
 
     Private Sub Panel2_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel2.Paint
         e.Graphics.Clear(Panel2.BackColor)
-        e.Graphics.DrawLine(New Pen(Color.DimGray, 2), 0, 0, Me.ClientRectangle.Width, 0)
+        Using Line As New Pen(Color.DimGray, 2)
+            e.Graphics.DrawLine(Line, 0, 0, Me.ClientRectangle.Width, 0)
+        End Using
     End Sub
 
 

@@ -180,8 +180,8 @@ Partial Public Class CanvasSlider
 
             If IsNothing(_Canvas) Then Exit Sub
 
-            ' Content shorter than the view is pinned to the top and stops sliding.
-            If _Content.Height < PB.ClientRectangle.Height Then
+            ' Content shorter than the view, or none yet, is pinned to the top and stops sliding.
+            If IsNothing(_Content) OrElse _Content.Height < PB.ClientRectangle.Height Then
                 CurrentY = 0
                 Slides = False
             End If

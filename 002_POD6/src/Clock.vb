@@ -18,6 +18,7 @@ Public Class Clock
         Try
             Dim clockReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("TIME", True)
             clockReg.SetValue("TimeZoneInformation", Clock.TimeZoneInformation)
+            clockReg.Close()
         Catch ex As Exception
 
         End Try

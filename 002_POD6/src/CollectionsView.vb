@@ -280,8 +280,8 @@ Public Class CollectionsView
 
     Private Sub CompleteCollection()
         ' Saving happens before the confirmation, and both answers close this view; "Next Batch"
-        ' starts a new one first.
-        SaveTransaction()
+        ' starts a new one first. A failed save leaves the view open.
+        If Not SaveTransaction() Then Exit Sub
         Dim Str As String = MsgBox(Me.TopLevelControl, "Confirm Collections" & vbCrLf & vbCrLf & BottomTx.Text & vbCrLf & vbCrLf & LocTx.Text, "Collections", {"Next Batch", "Finish"}, My.Resources.OmniDesigner_Collect)
         If Str = "Next Batch" Then
             MainFrm.StartCollections()
@@ -294,12 +294,14 @@ Public Class CollectionsView
         Dim Collections As Core.Elements.Collections, Str As String, SLevels As String
         Collections = New Core.Elements.Collections
         Dim Item As Core.Elements.Collections.CollectionItem = Nothing
-        ' New items are appended to the existing file; if loading fails, an empty set is used and
-        ' the save writes only this collection.
+        ' New items are appended to the existing file; if loading fails, nothing is saved, so the
+        ' stored collections are kept.
         If System.IO.File.Exists(Paths.Transactions & "Collections.xml") Then
             Try
                 Collections = Collections.Load(Paths.Transactions & "Collections.xml")
             Catch ex As Exception
+                MsgBox(Me.TopLevelControl, ex.Message, "Exception")
+                Return False
             End Try
         End If
 
@@ -367,7 +369,8 @@ Public Class CollectionsView
         While True
             Dim Ans As String
             Ans = InputBox(Me.TopLevelControl, pnl, "Select Courier:", "Collections, Courier", {"Cancel"}, , "OK")
-            If Ans = "Cancel" Then
+            If Ans = "Cancel" OrElse IsDisposed Then
+                pnl.Dispose()
                 Return Nothing
             ElseIf Len(selectedCourier) > 0 Then
                 pnl.Dispose()
@@ -405,7 +408,8 @@ Public Class CollectionsView
         While True
             Dim Ans As String
             Ans = InputBox(Me.TopLevelControl, pnl, "Select Service Level:", "Collections, Service", {"Cancel"}, , "OK")
-            If Ans = "Cancel" Then
+            If Ans = "Cancel" OrElse IsDisposed Then
+                pnl.Dispose()
                 Return Nothing
             ElseIf Len(selectedServiceLevel) > 0 Then
                 pnl.Dispose()

@@ -90,6 +90,8 @@ Public Class DamagesView
 #Region "Events"
 
     Private Sub DoneCmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DoneCmd.Click
+        ' One camera per record: Done stays off while it runs.
+        DoneCmd.Enabled = False
         ShowCamera()
     End Sub
 
@@ -108,8 +110,9 @@ Public Class DamagesView
     End Sub
 
     Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ScanTx.KeyPress
-        ' Enter calls the handler directly, so it runs even while DoneCmd is disabled.
-        If e.KeyChar = Chr(13) Then DoneCmd_Click(Nothing, Nothing)
+        ' Enter does what Done does, and only while Done is enabled: with a barcode, and not
+        ' while the camera runs.
+        If e.KeyChar = Chr(13) AndAlso DoneCmd.Enabled Then DoneCmd_Click(Nothing, Nothing)
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTx.TextChanged
@@ -131,11 +134,11 @@ Public Class DamagesView
 
         If IO.File.Exists(Paths.Transactions & "Damages.xml") Then
             Try
-                ' If loading fails, t keeps the freshly constructed instance and this record is
-                ' added to it.
                 t = t.Load(Paths.Transactions & "Damages.xml")
             Catch ex As Exception
-
+                ' Nothing is saved over a file that could not be read.
+                MsgBox(Me.TopLevelControl, ex.Message, "Exception", Nothing, Nothing)
+                Return False
             End Try
         End If
 

@@ -129,6 +129,9 @@ Public Class DeliveriesView
             Try
                 Store = Store.Load(Paths.Transactions & "Deliveries.xml")
             Catch ex As Exception
+                ' Nothing is saved over a file that could not be read.
+                MsgBox(Me.TopLevelControl, ex.Message, "Exception")
+                Return False
             End Try
         End If
 

@@ -147,6 +147,7 @@ Partial Public Class GDIButton
     End Property
 
     Public Sub New()
+        InitializeComponent()
     End Sub
 
     Private Sub GDIButton_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint

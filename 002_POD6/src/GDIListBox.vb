@@ -175,6 +175,7 @@ Public Class GDIListBox
                 ' visible ones.
                 If PosY >= Me.ClientRectangle.Height + LeadIn Then Exit For
             Next
+            g.Dispose()
 
         Catch ex As Exception
         End Try

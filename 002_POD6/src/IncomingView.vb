@@ -37,7 +37,7 @@ Public Class IncomingView
             Couriers = Database.SQLiteInterop.ExecuteReader(Paths.DatabasePath, "select * from tblCourier")
             CourierTx.Items.Clear()
             ' Only rows with a non-empty name become items. SaveTransaction maps SelectedIndex
-            ' straight back to Couriers.Rows.
+            ' back to Couriers' rows with a name.
             For Each Row As DataRow In Couriers.Rows
                 If Len(Row("CourierName") & "") > 0 Then
                     CourierTx.Items.Add(Row("CourierName") & "")
@@ -244,6 +244,8 @@ Public Class IncomingView
                 c.Visible = False
             End If
         Next
+        ' Step 2 holds the fields the settings may mark unused or optional.
+        If Index = 2 Then UpdateStatus()
         Me.ResumeLayout()
     End Sub
 
@@ -275,7 +277,9 @@ Public Class IncomingView
             Try
                 Store = Store.Load(Paths.Transactions & "Incoming.xml")
             Catch ex As Exception
-
+                ' Nothing is saved over a file that could not be read.
+                MsgBoxControllerExtender.MsgBox(Me.TopLevelControl, ex.Message, "Exception", Nothing, Nothing)
+                Return False
             End Try
 
         End If
@@ -305,23 +309,22 @@ Public Class IncomingView
         NewRec.RecipientLocationCode = dv1.Rows(0)("LocationCode") & ""
         If CourierTx.SelectedIndex <> -1 Then
             NewRec.Courier = CourierTx.Text
-            ' The combo index is used as the row index. This only lines up while no tblCourier row
-            ' was skipped for an empty name. The same holds for the package type, service level
-            ' and location lookups below.
-            NewRec.CourierID = Couriers.Rows(CourierTx.SelectedIndex)("CourierID")
+            ' The combo index counts only the rows with a name, as Init filled the combo. The same
+            ' holds for the package type, service level and location lookups below.
+            NewRec.CourierID = New DataView(Couriers, "Len(IsNull(CourierName, '')) > 0", "", DataViewRowState.CurrentRows).Item(CourierTx.SelectedIndex)("CourierID")
         End If
         If PackageTypeTx.SelectedIndex <> -1 Then
             NewRec.PackageType = PackageTypeTx.Text
-            NewRec.PackageTypeID = PackageTypes.Rows(PackageTypeTx.SelectedIndex)("PackageTypeID")
+            NewRec.PackageTypeID = New DataView(PackageTypes, "Len(IsNull(PackageType, '')) > 0", "", DataViewRowState.CurrentRows).Item(PackageTypeTx.SelectedIndex)("PackageTypeID")
         End If
 
         If ServiceLevelTx.SelectedIndex <> -1 Then
             NewRec.ServiceLevel = ServiceLevelTx.Text
-            NewRec.ServiceLevelID = ServiceLevels.Rows(ServiceLevelTx.SelectedIndex)("ServiceLevelID")
+            NewRec.ServiceLevelID = New DataView(ServiceLevels, "Len(IsNull(ServiceLevelName, '')) > 0", "", DataViewRowState.CurrentRows).Item(ServiceLevelTx.SelectedIndex)("ServiceLevelID")
         End If
         If RecvAt.SelectedIndex <> -1 Then
             NewRec.RectAt = RecvAt.Text
-            NewRec.RectAtID = MRPS.Rows(RecvAt.SelectedIndex)("LocationID")
+            NewRec.RectAtID = New DataView(MRPS, "Len(IsNull(LocationName, '')) > 0", "", DataViewRowState.CurrentRows).Item(RecvAt.SelectedIndex)("LocationID")
         End If
 
         If SenderTx.SelectedIndex <> -1 Then

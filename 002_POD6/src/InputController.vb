@@ -40,8 +40,8 @@ Public Class InputController
         InputController_Resize(Nothing, Nothing)
         InputControl.Focus()
         ' Pumps messages until a button click or Enter sets hasResult, so the call blocks like a
-        ' modal dialog.
-        Do While Len(hasResult) <= 0
+        ' modal dialog. A dialog disposed with its window ends the wait with no answer.
+        Do While Len(hasResult) <= 0 AndAlso Not IsDisposed
             Application.DoEvents()
             Threading.Thread.Sleep(1)
         Loop
@@ -55,7 +55,9 @@ Public Class InputController
 
     Private Sub Footer_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Footer.Paint
         e.Graphics.Clear(Footer.BackColor)
-        e.Graphics.DrawLine(New Pen(Color.DimGray, 2), 0, 0, Me.ClientRectangle.Width, 0)
+        Using Line As New Pen(Color.DimGray, 2)
+            e.Graphics.DrawLine(Line, 0, 0, Me.ClientRectangle.Width, 0)
+        End Using
     End Sub
     Private Sub Btn_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim mBtn As GDIButton = CType(sender, GDIButton)

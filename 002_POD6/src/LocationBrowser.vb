@@ -288,7 +288,8 @@ Public Class LocationBrowser
             LastParent = ParentID
             LocationList.Clear()
         End If
-        If ParentID = 0 Then
+        ' Back follows the level shown, LastParent, not a level whose rows are only added to it.
+        If LastParent = 0 Then
             Me.BackCmd.Visible = False
         Else
             Me.BackCmd.Visible = True

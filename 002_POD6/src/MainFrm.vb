@@ -20,7 +20,7 @@ Public Class MainFrm
                 Catch ex As Exception
                     MsgBox("Error Extracting Update", MsgBoxStyle.Exclamation)
                 End Try
-                MsgBox("Software Updated " & Globals.Version, MsgBoxStyle.Information)
+                If Success Then MsgBox("Software Updated " & Globals.Version, MsgBoxStyle.Information)
             Catch ex As Exception
                 MsgBox("Software Update Failed: " & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
             End Try

@@ -104,9 +104,9 @@ Public Class MenuView
 
 
     ''' <summary>
-    ''' Adds one row step each time a row of CellCount items fills. With Padding 40, ItemHeight 100
-    ''' and four items in two columns, the loop adds one step of 120, when the third item starts row
-    ''' two.
+    ''' Adds one row step, as DrawMenu steps its rows, each time a row of CellCount items fills. With
+    ''' Padding 40, ItemHeight 100 and four items in two columns, the loop adds one step of 143, when
+    ''' the third item starts row two.
     ''' </summary>
     Private ReadOnly Property CalculateHeight(ByVal ItemHeight As Integer) As Integer
         Get
@@ -114,12 +114,12 @@ Public Class MenuView
             Dim Alpha As Integer = 0
             For I As Integer = 0 To Me.Items.MenuItems.Count - 1
                 If Me.CellCount = Alpha Then
-                    Alpha = 0 : Beta += ItemHeight + (Me.Padding / 2)
+                    Alpha = 0 : Beta += ItemHeight + Me.Padding + 3
                 End If
                 Alpha += 1
             Next
 
-            If Me.Items.MenuItems.Count & 2 <> 0 Then Beta += ItemHeight + (Me.Padding / 2)
+            If Me.Items.MenuItems.Count & 2 <> 0 Then Beta += ItemHeight + Me.Padding + 3
             Beta += Me.Padding
             Return Beta + Me.Padding
 
@@ -238,6 +238,7 @@ Public Class MenuView
                 Gfx.DrawImage(Cache, Me.Items.MenuItems.Item(i).Dest, New Rectangle(0, 0, Me.Items.MenuItems.Item(i).Img.Width, Me.Items.MenuItems.Item(i).Img.Height), Drawing.GraphicsUnit.Pixel)
 
                 G.Dispose()
+                Cache.Dispose()
                 '**** IconGlow Ver 2 End
 
 

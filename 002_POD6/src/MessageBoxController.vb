@@ -34,8 +34,8 @@ Public Class MessageBoxController
         MessageBoxController_Resize(Nothing, Nothing)
 
         ' Pumping messages here lets button clicks run while this call blocks; Sleep(1) keeps the
-        ' wait from spinning the CPU.
-        While Len(hasResult) <= 0
+        ' wait from spinning the CPU. A box disposed with its window ends the wait with no answer.
+        While Len(hasResult) <= 0 AndAlso Not IsDisposed
             Application.DoEvents()
             Threading.Thread.Sleep(1)
         End While
@@ -47,7 +47,9 @@ Public Class MessageBoxController
 
     Private Sub Footer_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Footer.Paint
         e.Graphics.Clear(Me.Footer.BackColor)
-        e.Graphics.DrawLine(New Pen(System.Drawing.Color.DimGray, 2), 0, 0, Me.ClientRectangle.Width, 0)
+        Using Line As New Pen(System.Drawing.Color.DimGray, 2)
+            e.Graphics.DrawLine(Line, 0, 0, Me.ClientRectangle.Width, 0)
+        End Using
     End Sub
 
     Private Sub Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

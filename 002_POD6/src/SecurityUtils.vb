@@ -36,7 +36,7 @@ Public Class SecurityUtils
         Else
             If Not bEncrypt Then
                 For nStringOffset = 1 To Len(sMessage) Step 2
-                    sWork += Chr(CInt("&H" & Mid(sMessage, nStringOffset, 2)))
+                    sWork += ChrW(CInt("&H" & Mid(sMessage, nStringOffset, 2)))
                 Next
             Else
                 sWork = sMessage
@@ -95,7 +95,7 @@ Public Class SecurityUtils
                 Else
                     nKeyOffset += 1
                 End If
-                sTemp = CStr(Chr(AscW(CStr(Mid(sMessage, nStringOffset, 1))) Xor AscW(CStr(sKeyOffset))))
+                sTemp = CStr(ChrW(AscW(CStr(Mid(sMessage, nStringOffset, 1))) Xor AscW(CStr(sKeyOffset))))
                 sResult += sTemp
             Next
             Return sResult

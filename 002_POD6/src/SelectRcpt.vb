@@ -10,12 +10,12 @@ Public Class SelectRcpt
     Dim CurrentRowIndex As Integer = -1
     Private RcptID As Integer = -1
     ''' <summary>
-    ''' Blocks the caller by pumping messages until a button hides the control; returns -1 when
-    ''' cancelled.
+    ''' Blocks the caller by pumping messages until a button hides the control, or its window
+    ''' goes; returns -1 when cancelled.
     ''' </summary>
     Public Function waitForSelection() As Integer
         RcptID = -1
-        While Me.Visible = True
+        While Me.Visible = True AndAlso Not IsDisposed
             System.Windows.Forms.Application.DoEvents()
             System.Threading.Thread.Sleep(1)
         End While

@@ -78,7 +78,7 @@ Public Module ServiceModule
                 FS = IO.File.Open(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 FileSize = FS.Length
                 FirstRun = True
-                Do Until FileFlushed = FileSize
+                Do Until FileFlushed >= FileSize
                     If Not IsNothing(PI) Then
                         PI.I = CInt(FileFlushed)
                         PI.Max = CInt(FileSize)
@@ -88,6 +88,8 @@ Public Module ServiceModule
 
                     ReDim Buffer(ServiceClient.ChunkSize - 1)
                     DataRead = FS.Read(Buffer, 0, Buffer.Length)
+                    ' A file that shrank while it was sent ends here.
+                    If DataRead = 0 Then Exit Do
                     ' Trims the final short chunk so only the bytes actually read are sent.
                     If DataRead > 0 Then ReDim Preserve Buffer(DataRead - 1)
 
@@ -206,7 +208,7 @@ Public Class FileArchive
             Try
                 ' A file that fails to open is skipped and gets no index entry. Data and index
                 ' must stay in the same order for Extract.
-                FS = File.Open(SourceFile, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite)
+                FS = File.Open(SourceFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
                 FS.Position = 0
 
                 ' This size goes into the index, and Extract reads back exactly this many
@@ -308,6 +310,10 @@ Public Class FileArchive
 
                     FS.Close() : FS.Dispose() : FS = Nothing
                 Catch Ex As Exception
+                    ' The entry's bytes are still read, so the next entry starts at the right
+                    ' offset.
+                    Dim Discard As Stream = Stream.Null
+                    TransferStream(GZ, Discard, SubSize)
                 End Try
             End If
         Next SubFile
@@ -481,6 +487,10 @@ Remake:         T = New System.Threading.Thread(New System.Threading.ThreadStart
             ' An empty file skips the loop and raises no event.
             Do Until BytesToSend = 0
                 If hasDisposed Then GoTo ThreadExit
+                ' Pause_ holds the next packet until Resume_ or Dispose.
+                Do While Paused And Not hasDisposed
+                    System.Threading.Thread.Sleep(100)
+                Loop
                 Status = TransferState.Transfering
                 Application.DoEvents()
 
@@ -504,9 +514,9 @@ Remake:         T = New System.Threading.Thread(New System.Threading.ThreadStart
                 ControlToMonitor.Invoke(DelagateStatus, BytesSent, TotalLength, N, Status, F)
             Loop
         Catch ex As Exception
-            ' Errors after the last byte, or while opening the file (BytesToSend still 0),
-            ' raise no event.
-            If Not BytesToSend = 0 Then
+            ' Errors after the last byte raise no event; a file that cannot be opened (F still
+            ' Nothing) reports TransferError.
+            If Not BytesToSend = 0 OrElse IsNothing(F) Then
                 Status = TransferState.TransferError
                 If Status = TransferState.TransferError Then
                     ControlToMonitor.Invoke(DelagateStatus, BytesSent, TotalLength, N, Status, F)

@@ -75,6 +75,9 @@ Public Class SignatureController
     Private Sub CancelCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelCmd.Click
         ' Empty strings for all three values mean no signature was taken. The event is raised
         ' before Release disposes this control.
+        If Me.AllowOrientation Then
+            Microsoft.WindowsCE.Forms.SystemSettings.ScreenOrientation = Microsoft.WindowsCE.Forms.ScreenOrientation.Angle0
+        End If
         RaiseEvent SignatureReady(Me, String.Empty, String.Empty, String.Empty)
         Call Release()
     End Sub
@@ -180,6 +183,7 @@ Public Class SignatureController
         Call SigG.DrawString(Stamp, TextFont, New SolidBrush(Color.DimGray), CSng(PB.ClientRectangle.Width - TextSize.Width - 10), CSng(PB.ClientRectangle.Height - TextSize.Height - 10))
         ' Width and height minus 2 keep the 2-pixel border inside the image.
         Call SigG.DrawRectangle(New Pen(Color.DimGray, 2), 0, 0, CurrentDisplayedImage.Width - 2, CurrentDisplayedImage.Height - 2)
+        SigG.Dispose()
 
         ' The file is named by tick count and is left on disk for the event handler. The bitmap is
         ' disposed first, so only the path is passed on.
@@ -247,9 +251,10 @@ Public Class SignatureController
     Private isDwn As Boolean
     Private Sub ScanBadgeTx_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ScanBadgeTx.KeyPress
         If e.KeyChar = vbCr Then
-            ' Single quotes are stripped from the badge ID before the lookup.
+            ' Single quotes are stripped from the badge ID before the lookup. Its length must lie
+            ' within the limits, as CollectionsView reads a badge.
             Dim BadgeID As String = Replace(ScanBadgeTx.Text, "'", String.Empty)
-            If Config.tblSystem.IDBadgeMinLength >= Len(BadgeID) And Len(BadgeID) <= Config.tblSystem.IDBadgeMaxLength Then
+            If Len(BadgeID) < Config.tblSystem.IDBadgeMinLength Or Len(BadgeID) > Config.tblSystem.IDBadgeMaxLength Then
                 MsgBox("Invalid Badge ID", MsgBoxStyle.Exclamation, "ElroLor")
                 ScanBadgeTx.Focus()
                 Exit Sub

@@ -311,7 +311,8 @@ Public Class SplatController
         Next
 
         Me.NotePhotosCached.Clear()
-        Me.NotePhotosCached.Clear()
+        Me.NoteStringsCached.Clear()
+        Me.NoteLocationsCached.Clear()
         Me.NoteColoursCached.Clear()
 
         Me.PB.Image = Nothing
@@ -513,7 +514,9 @@ Public Class SplatController
     Private Sub Panel2_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Panel2.Paint
         e.Graphics.Clear(Me.Panel2.BackColor)
         ' Draws a separator line along the top edge of the footer.
-        e.Graphics.DrawLine(New Pen(Color.DimGray, 2), 0, 0, Me.ClientRectangle.Width, 0)
+        Using Line As New Pen(Color.DimGray, 2)
+            e.Graphics.DrawLine(Line, 0, 0, Me.ClientRectangle.Width, 0)
+        End Using
     End Sub
 
 #End Region

@@ -486,6 +486,8 @@ Public Class SyncDevice
             Dim ContentLength As Long = myHttpWebResponse.ContentLength
             Output = File.Open(DestFile & ".tmp", FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
             Output.Position = 0
+            ' A longer file left by an earlier download must not keep its tail.
+            Output.SetLength(0)
             Dim Downloaded As Long = 0
             While Downloaded <> ContentLength
                 Dim PacketSize As Integer = 102400 * 1.5
@@ -498,6 +500,8 @@ Public Class SyncDevice
                 Downloaded += ReadLng
                 UpdateProgress(State, Downloaded, ContentLength)
             End While
+            ' A download cut short never replaces the database.
+            If Downloaded <> ContentLength Then Throw New IOException("Download incomplete: " & Downloaded & " of " & ContentLength & " bytes")
             Output.Close()
             Output.Dispose()
             Output = Nothing
@@ -509,6 +513,8 @@ Public Class SyncDevice
             If File.Exists(DestFile) Then File.Delete(DestFile)
             IO.File.Move(DestFile & ".tmp", DestFile)
         Catch Ex As Exception
+            WriteLog("- Error: " & Ex.Message)
+            ThrowError(Ex.Message)
             Return False
         Finally
             If Not IsNothing(Output) Then Output.Close()

@@ -25,15 +25,15 @@ Public Class TextBox
     End Property
 
     ''' <summary>
-    ''' Any nonzero ScrollBars value reads as True. Setting False gives None (0), and True converts
-    ''' through CInt(True), which is -1.
+    ''' Any nonzero ScrollBars value reads as True. Setting False gives None, and True gives
+    ''' Vertical.
     ''' </summary>
     Public Shadows Property ScrollBars() As Boolean
         Get
             Return CType(CInt(InputBox.ScrollBars), Boolean)
         End Get
         Set(ByVal Value As Boolean)
-            InputBox.ScrollBars = CType(CInt(Value), System.Windows.Forms.ScrollBars)
+            InputBox.ScrollBars = If(Value, System.Windows.Forms.ScrollBars.Vertical, System.Windows.Forms.ScrollBars.None)
         End Set
     End Property
 

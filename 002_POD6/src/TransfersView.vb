@@ -171,6 +171,9 @@ Public Class TransfersView
             Try
                 TransactionFile = TransactionFile.Load(Paths.Transactions & "Transfers.xml")
             Catch ex As Exception
+                ' Nothing is saved over a file that could not be read.
+                MsgBoxControllerExtender.MsgBox(Me.TopLevelControl, ex.Message(), "Exception", Nothing, Nothing)
+                Return False
             End Try
         End If
 

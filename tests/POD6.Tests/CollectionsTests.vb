@@ -20,6 +20,12 @@ Public Class CollectionsTests
         Device.Enter(View, "LocationTx", "LOC3")
         Device.Enter(View, "ScanTx", "C1")
         Device.Enter(View, "ScanTx", "C2")
+        ' A file that cannot be read is not saved over, and the collection stays on screen.
+        Dim Spoilt As String = Device.Spoil("Collections.xml")
+        Device.Press(View, "DoneCmd")
+        Device.Answer("OK")
+        Assert.Equal(Spoilt, IO.File.ReadAllText(Device.AppDir & "Transactions/Collections.xml"))
+        Device.Forget("Collections.xml")
         Device.Press(View, "DoneCmd")
         Assert.Contains("2 Items Scanned", Device.Answer("Finish"))
         Device.WaitFor(Function() View.IsDisposed)

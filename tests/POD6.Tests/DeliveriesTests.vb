@@ -19,6 +19,13 @@ Public Class DeliveriesTests
         Device.Press(View, "DoneCmd")
         Assert.Equal("Please scan at least one barcode.", Device.Answer("OK"))
         Device.Enter(View, "ScanTx", "PKG1001")
+        ' A file that cannot be read is not saved over, and the delivery stays on screen.
+        Dim Spoilt As String = Device.Spoil("Deliveries.xml")
+        Device.Press(View, "DoneCmd")
+        Device.Answer("No")
+        Device.Answer("OK")
+        Assert.Equal(Spoilt, IO.File.ReadAllText(Device.AppDir & "Transactions/Deliveries.xml"))
+        Device.Forget("Deliveries.xml")
         Device.Press(View, "DoneCmd")
         Assert.Equal("Do you require a signature?", Device.Answer("No"))
         Assert.StartsWith("Confirm Deliveries", Device.Answer("Finish"))
@@ -59,6 +66,34 @@ Public Class DeliveriesTests
         Assert.Equal("3", Item.LocationID)
         Assert.Equal("Jane Smith", Item.Signatory)
         Assert.True(Device.Inked(Device.AppDir & "Attachments/" & Item.SignatureFileName))
+    End Sub
+
+    <Fact>
+    Public Sub ASignatoryIsFoundByABadgeOfTheProfilesLength()
+        Device.Ready()
+        Dim Profile As String = IO.Path.Combine(Backend.CustomerData, "system.xml")
+        Dim Shipped As String = IO.File.ReadAllText(Profile)
+        IO.File.WriteAllText(Profile, Shipped.Replace("<GroupName>", "<IDBadgeMinLength>6</IDBadgeMinLength><IDBadgeMaxLength>6</IDBadgeMaxLength><GroupName>"))
+        Try
+            Device.Press(Device.Sync("Quick Sync"), "DoneCmd")
+            Dim View As Control = OpenDeliveries()
+            Device.Enter(View, "LocationTx", "LOC3")
+            Device.Enter(View, "ScanTx", "PKG1001")
+            Device.Press(View, "DoneCmd")
+            Device.Answer("Yes")
+            Dim Pad As Control = Device.View("SignatureController")
+            Device.Enter(Pad, "ScanBadgeTx", "B100011")
+            Assert.Equal("Invalid Badge ID", Device.AnswerMsgBox("OK"))
+            Device.Enter(Pad, "ScanBadgeTx", "B10001")
+            Assert.Equal("Jane Smith", Device.TextOf(Pad, "SignatoryTx"))
+            Device.Press(Pad, "CancelCmd")
+            Device.Press(View, "CancelCmd")
+            Device.Press(View, "CancelCmd")
+            Device.WaitFor(Function() View.IsDisposed)
+        Finally
+            IO.File.WriteAllText(Profile, Shipped)
+        End Try
+        Device.Press(Device.Sync("Quick Sync"), "DoneCmd")
     End Sub
 
     <Fact>

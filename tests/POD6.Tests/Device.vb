@@ -346,6 +346,15 @@ Public Class Device
         Return New T().Load(AppDir & "Transactions/" & Name)
     End Function
 
+    ''' <summary>
+    ''' Leaves a transaction file that cannot be read, as a write cut short leaves it, and
+    ''' returns what it holds.
+    ''' </summary>
+    Public Shared Function Spoil(ByVal Name As String) As String
+        File.WriteAllText(AppDir & "Transactions/" & Name, "<Items><Item>")
+        Return File.ReadAllText(AppDir & "Transactions/" & Name)
+    End Function
+
     Public Shared Sub Forget(ByVal Name As String)
         If File.Exists(AppDir & "Transactions/" & Name) Then File.Delete(AppDir & "Transactions/" & Name)
     End Sub
@@ -364,21 +373,31 @@ Public Class Device
         Dim Middle As Integer = OnUI(Function() Screen.Height) \ 2
         Dim Y As Integer = Item.Dest.Y + Item.Dest.Height \ 2 + OnUI(Function() Slider.CurrentY)
         If Y < 10 OrElse Y > Middle * 2 - 10 Then
-            Mouse(Screen, "OnMouseDown", X, Middle)
-            Mouse(Screen, "OnMouseMove", X, Middle * 2 - Y)
-            Mouse(Screen, "OnMouseUp", X, Middle * 2 - Y)
-            Dim Last As Integer = Integer.MinValue
-            Do Until OnUI(Function() Slider.CurrentY) = Last
-                Last = OnUI(Function() Slider.CurrentY)
-                Thread.Sleep(300)
-            Loop
-            Y = Item.Dest.Y + Item.Dest.Height \ 2 + Last
+            Y = Item.Dest.Y + Item.Dest.Height \ 2 + Slide(Menu, X, Middle, Middle * 2 - Y)
         End If
         Tap(Screen, X, Y)
         ' The menu reports the choice from a 100 ms timer, after its highlight.
         Thread.Sleep(400)
         Settle()
     End Sub
+
+    ''' <summary>
+    ''' Drags the menu with a finger from one height to another, and returns where its content
+    ''' stands once it has stopped sliding.
+    ''' </summary>
+    Public Shared Function Slide(ByVal Menu As POD6.MenuView, ByVal X As Integer, ByVal FromY As Integer, ByVal ToY As Integer) As Integer
+        Dim Slider As POD6.CanvasSlider = CType(Field(Menu, "Slider"), POD6.CanvasSlider)
+        Dim Screen As Control = OnUI(Function() Slider.Controls(0))
+        Mouse(Screen, "OnMouseDown", X, FromY)
+        Mouse(Screen, "OnMouseMove", X, ToY)
+        Mouse(Screen, "OnMouseUp", X, ToY)
+        Dim Last As Integer = Integer.MinValue
+        Do Until OnUI(Function() Slider.CurrentY) = Last
+            Last = OnUI(Function() Slider.CurrentY)
+            Thread.Sleep(300)
+        Loop
+        Return Last
+    End Function
 
     ''' <summary>
     ''' Waits for the program's own message box, presses the button with that caption and returns

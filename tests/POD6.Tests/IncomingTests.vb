@@ -1,3 +1,4 @@
+Imports System.IO
 Imports POD6.Core.Elements
 
 <Collection("Device")>
@@ -34,6 +35,12 @@ Public Class IncomingTests
         Device.SetText(View, "TextBox1", "Left at reception")
         Device.Press(View, "NextCmd")
         Device.WaitFor(Function() Device.Named(View, "NextCmd").Text = "Finish")
+        ' A file that cannot be read is not saved over, and the item stays on screen.
+        Dim Spoilt As String = Device.Spoil("Incoming.xml")
+        Device.Press(View, "NextCmd")
+        Device.Answer("OK")
+        Assert.Equal(Spoilt, File.ReadAllText(Device.AppDir & "Transactions/Incoming.xml"))
+        Device.Forget("Incoming.xml")
         Device.Press(View, "NextCmd")
         Device.WaitFor(Function() View.IsDisposed)
 

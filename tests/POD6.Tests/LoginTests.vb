@@ -21,6 +21,12 @@ Public Class LoginTests
         Device.WaitFor(Function() Login.IsDisposed)
         Device.WaitFor(Function() Device.Status().Contains("[postman]"))
         Assert.Contains("Deliveries", Device.MenuCaptions())
+        ' The longer menu slides down as far as its last caption, drawn 10 pixels below its icon.
+        Dim Menu As POD6.MenuView = Device.OnUI(Function() Device.MainMenu())
+        Dim Screen As Control = Device.OnUI(Function() Device.Named(Menu, "Slider").Controls(0))
+        Dim Shown As Integer = Device.Slide(Menu, 100, 250, -1000)
+        Dim Last As POD6.MenuView.MenuItem = Device.OnUI(Function() Menu.Items.MenuItems.Last())
+        Assert.InRange(Last.Dest.Bottom + 10 + Device.OnUI(Function() Menu.Font.Height) + Shown, 0, Device.OnUI(Function() Screen.Height))
 
         Device.TapMenu("Logout")
         Assert.Equal("Are you sure you want to logout?", Device.Answer("No"))

@@ -15,6 +15,27 @@ Public Class StartTests
         Device.WaitFor(Function() Login.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub AMessageOrInputBoxStopsWaitingWhenItsWindowGoesAway()
+        Device.Start()
+        Dim Answers As New List(Of String)
+        Dim Host As Panel = Nothing
+        Dim Boxes As New List(Of Action) From {
+            Sub() Answers.Add(POD6.MsgBoxControllerExtender.MsgBox(Host, "Waiting")),
+            Sub() Answers.Add(POD6.InputControllerExtender.InputBox(Host, New System.Windows.Forms.TextBox, "Waiting"))}
+        For Each Box As Action In Boxes
+            Device.OnUI(Sub()
+                            Host = New Panel With {.Dock = DockStyle.Fill}
+                            Device.Main.Controls.Add(Host)
+                            Host.BringToFront()
+                        End Sub)
+            Device.Post(Box)
+            Device.OnUI(Sub() Host.Dispose())
+            Device.WaitFor(Function() Answers.Count = Boxes.IndexOf(Box) + 1)
+        Next
+        Assert.Equal(New String() {"", ""}, Answers.ToArray())
+    End Sub
+
 End Class
 
 ''' <summary>

@@ -14,12 +14,14 @@ Public Class SyncTests
         Dim Before As Integer = Backend.Received("Transactions/Transfers").Length
         File.WriteAllText(Device.AppDir & "Transactions/Transfers.xml", "<Transfers><Items /></Transfers>")
         File.WriteAllBytes(Device.AppDir & "Attachments/1.sig.jpg", New Byte() {1, 2, 3})
+        ' What a longer download left behind is not kept in the new database.
+        File.WriteAllBytes(Device.AppDir & "elrolor.sql.tmp", New Byte(1000000) {})
         Dim Shipped As String = File.ReadAllText(Profile)
         File.WriteAllText(Profile, Shipped.Replace("<EnableOutgoing>true", "<EnableOutgoing>false"))
         Try
             Dim View As Control = Device.Sync("Sync Device")
             Assert.Equal("Sync Completed", Device.TextOf(View, "StatusTx"))
-            Assert.True(New FileInfo(Device.AppDir & "elrolor.sql").Length > 0)
+            Assert.Equal(File.ReadAllBytes(Path.Combine(Backend.CustomerData, "elrolor.sql")), File.ReadAllBytes(Device.AppDir & "elrolor.sql"))
             Dim Saved As New XmlDocument
             Saved.Load(Device.ConfigFile)
             Assert.Equal(7, Saved.SelectNodes("/Configuration/Locations/Location").Count)
@@ -70,6 +72,42 @@ Public Class SyncTests
             Backend.Start()
         End Try
         Device.Press(Device.Sync("Quick Sync"), "DoneCmd")
+
+        ' A database download that fails fails the sync too.
+        Dim Seed As String = Path.Combine(Backend.CustomerData, "seed.sql")
+        File.Move(Seed, Seed & ".off")
+        Try
+            Dim View As Control = Device.Sync("Sync Device")
+            Assert.Equal("Sync Failed", Device.TextOf(View, "StatusTx"))
+            Device.Press(View, "CancelCmd")
+        Finally
+            File.Move(Seed & ".off", Seed)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnUpdateArchiveGivesEachFileItsOwnBytesWhenOneCannotBeWritten()
+        Dim Release As String = Path.Combine(Path.GetTempPath(), "pod6-entries/")
+        Dim Target As String = Path.Combine(Path.GetTempPath(), "pod6-extracted")
+        Directory.CreateDirectory(Release)
+        For Each Name As String In {"a.txt", "b.txt", "c.txt"}
+            File.WriteAllText(Release & Name, "contents of " & Name)
+        Next
+        Dim Archive As New POD6.FileArchive(Path.Combine(Path.GetTempPath(), "pod6-entries.zif"))
+        Try
+            Archive.Add(Release)
+            ' The archive's first entry lands where a folder stands, so it cannot be written.
+            Dim Entries As String() = Directory.GetFiles(Release)
+            Directory.CreateDirectory(Target & "/" & Path.GetFileName(Entries(0)))
+            Archive.Extract(Target)
+            For Each Entry As String In Entries.Skip(1)
+                Assert.Equal(File.ReadAllText(Entry), File.ReadAllText(Target & "/" & Path.GetFileName(Entry)))
+            Next
+        Finally
+            Directory.Delete(Release, True)
+            Directory.Delete(Target, True)
+            File.Delete(Archive.Filename)
+        End Try
     End Sub
 
     <Fact>

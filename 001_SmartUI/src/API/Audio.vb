@@ -28,8 +28,9 @@ Class Audio
         ' The name must be the full manifest name. When none matches, GetManifestResourceStream
         ' returns Nothing and the next line throws.
         Dim stream As Stream = Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(FullResourceName)
-        Dim data() As Byte = New Byte(CInt(stream.Length)) {}
+        Dim data() As Byte = New Byte(CInt(stream.Length) - 1) {}
         stream.Read(data, 0, data.Length)
+        stream.Close()
         Return data
     End Function
 End Class

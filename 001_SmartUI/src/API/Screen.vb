@@ -38,9 +38,9 @@ Class Screen
         End Get
         Set(ByVal value As Boolean)
             On Error GoTo NoScreen
-            ' SHFullScreen receives the handle of the window holding mouse capture, not
-            ' Frm.Handle. Any error skips the remaining steps without notice.
-            Dim hOwner As IntPtr = GetCapture()
+            ' SHFullScreen receives the form's own window. Any error skips the remaining steps
+            ' without notice.
+            Dim hOwner As IntPtr = Frm.Handle
             If value Then
                 SHFullScreen(hOwner, SHFS_HIDETASKBAR)
                 Frm.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None

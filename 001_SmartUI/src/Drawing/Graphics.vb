@@ -171,7 +171,9 @@ Namespace Drawing
                     ' Offset is an absolute X here, not added to Dest.X.
                     X = Offset
             End Select
-            Gfx.DrawString(s, Font, New SolidBrush(Color), X, Y)
+            Using Brush As New SolidBrush(Color)
+                Gfx.DrawString(s, Font, Brush, X, Y)
+            End Using
         End Sub
 #End Region
 
@@ -206,7 +208,7 @@ Namespace Drawing
                     ' throws, the handler switches to Bitmap mode.
                     Dim factory As IImagingFactory = CType(ImagingFactory.GetImaging, IImagingFactory)
                     Dim imgBuffer() As Byte
-                    ReDim imgBuffer(resx.Length)
+                    ReDim imgBuffer(CInt(resx.Length) - 1)
                     resx.Read(imgBuffer, 0, imgBuffer.Length)
                     factory.CreateImageFromBuffer(imgBuffer, imgBuffer.Length, BufferDisposalFlag.BufferDisposalFlagNone, img)
                     HdcCache.Add(ResourceName, img)
@@ -218,6 +220,8 @@ Namespace Drawing
                 End Try
                 Exit Sub
 GDICompat:
+                ' The imaging attempt may have read the stream to its end.
+                resx.Position = 0
                 Dim ResxImage As New Bitmap(resx)
                 HdcCache.Add(ResourceName, ResxImage)
             End If
@@ -242,7 +246,7 @@ GDICompat:
                 Dim hdc As IntPtr = Gfx.GetHdc
 
                 On Error Resume Next
-                If IsNothing(ResourceImage) Then Exit Sub
+                If IsNothing(ResourceImage) Then Gfx.ReleaseHdc(hdc) : Exit Sub
                 ' The rectangle carries the right and bottom edges in its Width and Height. For
                 ' example, Dest (10, 20, 30, 40) passes 10, 20, 40, 60.
                 ResourceImage.Draw(hdc, New Rectangle(Dest.X, Dest.Y, Dest.X + Dest.Width, Dest.Y + Dest.Height), IntPtr.Zero)

@@ -31,8 +31,13 @@ Friend Class Delegator
         System.Threading.Thread.Sleep(Struct.Delay)
         Return Struct
     End Function
+    ''' <summary>
+    ''' ThreadList is locked for each read and change: callbacks end on pool threads.
+    ''' </summary>
     Public Sub stopTimeouts()
-        ThreadList.Clear()
+        SyncLock ThreadList
+            ThreadList.Clear()
+        End SyncLock
     End Sub
     Public Function setTimeout(ByVal DelegateMethod As SubDelegate, ByVal Param As Object, ByVal Delay As Integer, Optional ByVal InvokeTarget As System.Windows.Forms.Control = Nothing) As Boolean
         Try
@@ -47,7 +52,9 @@ Friend Class Delegator
                 .Param = Param
                 .InvokeTarget = InvokeTarget
             End With
-            ThreadList.Add(KeyN & TimeoutID, Struct)
+            SyncLock ThreadList
+                ThreadList.Add(KeyN & TimeoutID, Struct)
+            End SyncLock
             DTimeout.BeginInvoke(Struct, AddressOf CallbackTimeout, DTimeout)
             Return True
         Catch ex As Exception
@@ -57,8 +64,10 @@ Friend Class Delegator
     Private Sub CallbackTimeout(ByVal result As IAsyncResult)
         Dim DTimeout As TimeoutDelegate = CType(result.AsyncState, TimeoutDelegate)
         Dim Struct As TimeoutStructure = CType(DTimeout.EndInvoke(result), TimeoutStructure)
-        If Not ThreadList.Contains(KeyN & Struct.TimeoutID) Then Exit Sub
-        ThreadList.Remove(KeyN & Struct.TimeoutID)
+        SyncLock ThreadList
+            If Not ThreadList.Contains(KeyN & Struct.TimeoutID) Then Exit Sub
+            ThreadList.Remove(KeyN & Struct.TimeoutID)
+        End SyncLock
         Try
             If IsNothing(Struct.InvokeTarget) Then
                 Struct.DelegateMethod.Invoke(Struct.Param)

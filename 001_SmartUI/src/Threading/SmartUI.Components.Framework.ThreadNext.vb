@@ -24,27 +24,37 @@ Friend Class Thread2
         Manager = New System.Threading.Thread(AddressOf ProcessManager)
         Manager.Start()
     End Sub
+    ''' <summary>
+    ''' Each pass, every 100 ms, takes a due timeout off the list before calling it, so it runs
+    ''' once. The list is locked while a pass reads it, and unlocked for the call.
+    ''' </summary>
     Public Sub ProcessManager()
         Dim RemoveV As Boolean
-        Dim LastCount As Integer = Threads.Count - 1
-        For X As Integer = 0 To Threads.Count - 1
-            If hasDisposed = True Then Exit For
-            If Not LastCount = Threads.Count - 1 Then
-                NextProc()
-            End If
-            If Threads(X).Cancel = True Then
-                Threads.Remove(Threads(X))
-                RemoveV = True
-                Exit For
-            End If
-            If Not Threads(X).Ticks > DateTime.Now.Ticks Then
-                ThreadComplete(Threads(X))
-            End If
-        Next
-        If Not hasDisposed Then
+        Do
+            Dim Due As ProcessThread = Nothing, HasDue As Boolean = False
+            SyncLock Threads
+                Dim LastCount As Integer = Threads.Count - 1
+                For X As Integer = 0 To Threads.Count - 1
+                    If hasDisposed = True Then Exit For
+                    If Not LastCount = Threads.Count - 1 Then
+                        Exit For
+                    End If
+                    If Threads(X).Cancel = True Then
+                        Threads.Remove(Threads(X))
+                        RemoveV = True
+                        Exit For
+                    End If
+                    If Not Threads(X).Ticks > DateTime.Now.Ticks Then
+                        Due = Threads(X) : HasDue = True
+                        Threads.RemoveAt(X)
+                        Exit For
+                    End If
+                Next
+            End SyncLock
+            If HasDue Then ThreadComplete(Due)
+            If hasDisposed Then Exit Do
             System.Threading.Thread.Sleep(100)
-            NextProc()
-        End If
+        Loop
     End Sub
     Private Sub NextProc()
         ProcessManager()
@@ -76,12 +86,14 @@ Friend Class Thread2
     End Sub
  
     Public Sub CancelTimers()
-        For X As Integer = 0 To Threads.Count - 1
-            Dim Process As ProcessThread = Threads(X)
-            Process.Cancel = True
-            Threads(X) = Process
-        Next
-        Threads.Clear()
+        SyncLock Threads
+            For X As Integer = 0 To Threads.Count - 1
+                Dim Process As ProcessThread = Threads(X)
+                Process.Cancel = True
+                Threads(X) = Process
+            Next
+            Threads.Clear()
+        End SyncLock
 
     End Sub
     Public Sub setTimeout(ByVal TargetDelegate As CallBackDelegate, ByVal Param As Object, ByVal Milliseconds As Double)
@@ -92,7 +104,9 @@ Friend Class Thread2
             .Param = Param
             .Ticks = DateTime.Now.AddMilliseconds(Milliseconds).Ticks
         End With
-        Threads.Add(ProcessThread)
+        SyncLock Threads
+            Threads.Add(ProcessThread)
+        End SyncLock
         TThreadIndex += 1
     End Sub
 

@@ -71,7 +71,7 @@ Public Module ConversionInterop
 
                     sDatatype = "bit"
 
-                Case GetType(Integer).Name
+                Case GetType(Integer).Name, GetType(Long).Name
 
                     If dc.MaxLength = -1 Then
                         sDatatype = "INT"
@@ -80,11 +80,11 @@ Public Module ConversionInterop
                     End If
                 Case GetType(Object).Name
                     sDatatype = "int"
-                Case GetType(Decimal).Name
+                Case GetType(Decimal).Name, GetType(Double).Name
                     sDatatype = "decimal"
-                ' Unlisted types keep the type of the previous column, so a Double column after a
-                ' Boolean one gets "bit".
+                ' Unlisted types get the default, not the type of the previous column.
                 Case Else
+                    sDatatype = "nvarchar(50)"
             End Select
             ' autoIncrement applies only to the column named by PrimaryKey, compared without
             ' regard to case.

@@ -66,9 +66,6 @@ Retry:                                                                          
         Next
 
         Dim Schema As Database.TableSchema = Database.GetDataTableSchema(SourceTable)
-        ' The table is created or extended first so the command builder below can find every
-        ' column of SourceTable.
-        CreateTable(DestinationFileName, Schema) ' Create table if it doesn't exist
 
         Dim connectionString As String
         connectionString = "Data Source=" & DestinationFileName
@@ -78,6 +75,9 @@ Retry:                                                                          
         Dim da As SQLiteDataAdapter = Nothing
         Dim cb As SQLiteCommandBuilder = Nothing
         Try
+            ' The table is created or extended first so the command builder below can find every
+            ' column of SourceTable.
+            CreateTable(DestinationFileName, Schema) ' Create table if it doesn't exist
 
             sqlite_conn = New SQLiteConnection(connectionString)
             sqlite_conn.Open()
@@ -103,7 +103,7 @@ Retry:                                                                          
             End If
 
             da.AcceptChangesDuringFill = True
-            da.AcceptChangesDuringUpdate = True
+            da.AcceptChangesDuringUpdate = False
             ' Only Added and Modified rows produce writes; Unchanged rows in the selection are
             ' passed over.
             Dim i As Integer = da.Update(SourceTable.Select())
@@ -234,9 +234,11 @@ Retry:                                                                          
                 ' missing.
                 cs = TargetSchema.FindColumn(NewTable.Columns(i).ColumnName)
                 If IsNothing(cs) Then
+                    ' SQLite adds no PRIMARY KEY or NOT NULL column without a default, so a key
+                    ' column missing from an existing table is added as a plain column.
                     If NewTable.Columns(i).isPrimaryKey Then
                         sb.AppendLine("ALTER TABLE [" & Replace(NewTable.TableName, "]", "]]") & "] ")
-                        sb.AppendLine("ADD COLUMN [" & Replace(NewTable.Columns(i).ColumnName, "]", "]]") & "] " & NewTable.Columns(i).DataTypeSqLite & " NOT NULL PRIMARY KEY ")
+                        sb.AppendLine("ADD COLUMN [" & Replace(NewTable.Columns(i).ColumnName, "]", "]]") & "] " & NewTable.Columns(i).DataTypeSqLite & " ")
                     Else
                         sb.AppendLine("ALTER TABLE [" & Replace(NewTable.TableName, "]", "]]") & "] ")
                         sb.AppendLine("ADD COLUMN  [" & Replace(NewTable.Columns(i).ColumnName, "]", "]]") & "] " & NewTable.Columns(i).DataTypeSqLite & " ")

@@ -56,9 +56,12 @@ Public Class TaskMenu
     Public Sub Draw()
         ' A graphics object is created here instead of using the paint arguments, so Draw can also
         ' run from the state-change handler.
+        ' Each resource read makes a new bitmap, so each is read once and let go after drawing.
         Dim Gr As Graphics = Me.CreateGraphics
-        Gr.DrawImage(My.Resources.bg3, New Rectangle(0, 0, Me.ClientRectangle.Width + 30, Me.ClientRectangle.Height), New Rectangle(0, 0, My.Resources.bluebg.Width, My.Resources.bluebg.Height), GraphicsUnit.Pixel)
+        Dim Bg As Bitmap = My.Resources.bg3, Blue As Bitmap = My.Resources.bluebg
+        Gr.DrawImage(Bg, New Rectangle(0, 0, Me.ClientRectangle.Width + 30, Me.ClientRectangle.Height), New Rectangle(0, 0, Blue.Width, Blue.Height), GraphicsUnit.Pixel)
         Gr.Dispose()
+        Bg.Dispose() : Blue.Dispose()
 
         For Each g As Graphic In Components
             ' Matches on the runtime type name. A type with another name keeps its previous size

@@ -183,7 +183,8 @@ Class AdapterInfo
                 ai.Address(3).ToString("X2", CultureInfo.InvariantCulture) + ":" + _
                 ai.Address(4).ToString("X2", CultureInfo.InvariantCulture) + ":" + _
                 ai.Address(5).ToString("X2", CultureInfo.InvariantCulture)
-                MessageBox.Show(ai.Index & (" @MAC=" & (macStr & (" " & ai.CurrentIpAddress.IpAddress.String))))
+                ' An adapter with no current address shows none.
+                MessageBox.Show(ai.Index & (" @MAC=" & (macStr & (" " & If(IsNothing(ai.CurrentIpAddress), String.Empty, ai.CurrentIpAddress.IpAddress.String)))))
 
                 ' Next follows a pointer into the buffer at p, so the whole chain must be walked
                 ' before the LocalFree below.

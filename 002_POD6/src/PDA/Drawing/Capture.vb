@@ -37,8 +37,11 @@ Namespace PDA.Drawing
             BitBlt(DestHdc, 0, 0, Sz.Width, Sz.Height, WindowDc, 0, 0, SRCCOPY)
 
             SrcHdc.ReleaseHdc(DestHdc)
-            ' Both device contexts are released before the bitmap is handed out.
+            ' Both device contexts are released, and both Graphics disposed, before the bitmap is
+            ' handed out.
             Screen.BaseGraphics.ReleaseHdc(WindowDc)
+            SrcHdc.Dispose()
+            Screen.Dispose()
 
             Return ScreenShot
 
@@ -61,6 +64,8 @@ Namespace PDA.Drawing
 
             SrcHdc2.ReleaseHdc(DestHdc)
             Screen.ReleaseHdc(WindowDc)
+            SrcHdc2.Dispose()
+            Screen.Dispose()
 
             Return ScreenShot
 

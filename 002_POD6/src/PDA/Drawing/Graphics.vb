@@ -61,11 +61,19 @@ Namespace PDA.Drawing
                     ByVal hWnd As IntPtr) _
                     As IntPtr
         End Function
+        <DllImport("coredll", EntryPoint:="ReleaseDC", SetLastError:=True)> _
+        Private Shared Function ReleaseDC(ByVal hWnd As IntPtr, ByVal hDC As IntPtr) As Integer
+        End Function
+        ''' <summary>
+        ''' The screen device context taken by FromWindowDC, given back by Dispose.
+        ''' </summary>
+        Private WindowDC As IntPtr
         Public Shared Function FromWindowDC(ByVal Window As WindowHandles) As Graphics
             Dim CGfx As New Construct
 
             ' A null window handle asks for a device context covering the whole screen.
-            CGfx.BaseGraphics = System.Drawing.Graphics.FromHdc(GetWindowDC(IntPtr.Zero))
+            CGfx.WindowDC = GetWindowDC(IntPtr.Zero)
+            CGfx.BaseGraphics = System.Drawing.Graphics.FromHdc(CGfx.WindowDC)
             Return CGfx
         End Function
 
@@ -144,7 +152,7 @@ Namespace PDA.Drawing
                 Dim dImg As IImage = Nothing
                 Dim Imaging As IImagingFactory = IImaging.ImagingFactory.GetImaging
 
-                Dim imgData() As Byte = New Byte(Stream.Length) {}
+                Dim imgData() As Byte = New Byte(CInt(Stream.Length) - 1) {}
 
 
                 Stream.Read(imgData, 0, imgData.Length)
@@ -163,6 +171,8 @@ Namespace PDA.Drawing
             End Try
             Exit Sub
 GDIMETHOD:
+            ' The imaging attempt may have read the stream to its end.
+            Stream.Position = 0
             Dim Bitmap As New Bitmap(Stream)
             HdcCache.Add(ResourceName, Bitmap)
 
@@ -230,6 +240,7 @@ NOPE:
         End Sub
         Public Sub Dispose()
             Me.BaseGraphics.Dispose()
+            If WindowDC <> IntPtr.Zero Then ReleaseDC(IntPtr.Zero, WindowDC)
         End Sub
 
         Public Shared ReadOnly Property ScreenRect() As Rectangle
@@ -256,9 +267,10 @@ NOPE:
         End Sub
 
         Public Shared Sub DrawPNG(ByVal FileName As String, ByRef Dest As Bitmap, ByVal X As Integer, ByVal Y As Integer, ByVal W As Integer, ByVal H As Integer, ByVal ClearColor As Color)
+            Dim Gfx As PDA.Drawing.Graphics = Nothing
+            Dim Hdc As IntPtr
             Try
-                Dim Gfx As PDA.Drawing.Graphics = FromImage(Dest, ClearColor)
-                Dim Hdc As IntPtr
+                Gfx = FromImage(Dest, ClearColor)
                 Dim bTest As IImage = Nothing
                 If Not ClearColor = Color.Transparent Then Gfx.Clear(ClearColor)
                 ' The image is made before the device context is taken, so a failure leaves the
@@ -274,8 +286,9 @@ NOPE:
                 Gfx.Dispose()
 
             Catch ex As Exception
-                ' Nothing
-
+                ' Nothing is drawn; the device context and the Graphics are still let go.
+                If Hdc <> IntPtr.Zero Then Gfx.BaseGraphics.ReleaseHdc(Hdc)
+                If Not IsNothing(Gfx) Then Gfx.Dispose()
             End Try
         End Sub
     End Class

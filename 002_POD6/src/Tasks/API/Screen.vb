@@ -26,8 +26,8 @@ Friend Class Screen
         Set(ByVal Value As Boolean)
             ' Any failure jumps to the end and leaves the form partly changed, without raising.
             On Error GoTo errHandler
-            ' The task bar call targets the window holding mouse capture, not Frm.Handle.
-            Dim fhWnd As IntPtr = GetCapture()
+            ' The task bar call targets the form's own window.
+            Dim fhWnd As IntPtr = Frm.Handle
 
             If Value Then
                 Dim Result As Integer = SHFullScreen(fhWnd, SHFS_HIDETASKBAR)

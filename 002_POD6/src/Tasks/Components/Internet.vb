@@ -117,6 +117,7 @@ Public Class Signal
             iLeft = iLeft + iWidth + iEndCapTop
             iTop = CInt(iTop - (iHgt - (iEndCapTop / 2)))
         Next
+        G.Dispose()
     End Sub
 
 End Class

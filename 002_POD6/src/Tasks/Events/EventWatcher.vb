@@ -108,7 +108,7 @@ Public Class EventWatcher
             End If
 
             nCharging = GetBatteryCharging()
-            ' Charging and a failed read both come back as -1, and either one reads as True here.
+            ' Charging comes back as -1, which reads as True here; a failed read as 0.
             If State.ACPower <> nCharging Then
                 State.ACPower = nCharging
                 bRaised = True
@@ -220,10 +220,10 @@ Public Class EventWatcher
                 ' to -1 on return.
                 Return ps.ACLineStatus <> 0
             Else
-                Return -1
+                Return 0
             End If
         Catch ex As Exception
-            Return -1
+            Return 0
         End Try
     End Function
 

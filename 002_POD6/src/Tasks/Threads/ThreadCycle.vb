@@ -29,7 +29,11 @@ Public MustInherit Class ThreadCycle
 
     Private Sub MonitorRun()
         Do While Not Owner.IsDisposed
-            RaiseMonitor()
+            Try
+                RaiseMonitor()
+            Catch ex As Exception When Owner.IsDisposed OrElse Owner.Disposing OrElse Not Owner.IsHandleCreated
+                ' The owner's window went away between the check and the call.
+            End Try
             System.Threading.Thread.Sleep(sInThreadDelay)
         Loop
     End Sub

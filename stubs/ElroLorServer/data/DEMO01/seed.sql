@@ -35,6 +35,7 @@ INSERT INTO tblRecipient VALUES (3, 'Amy', 'Lee', 'Acme Ltd', '555-0103', 'amy.l
 INSERT INTO tblRecipient VALUES (4, 'Max', 'Stone', 'Branch', '555-0104', 'max.stone@example.com', 'LOC7', 2, '', 'B10004');
 
 CREATE TABLE tblCourier (CourierID int PRIMARY KEY, CourierName nvarchar(50));
+INSERT INTO tblCourier VALUES (4, '');
 INSERT INTO tblCourier VALUES (1, 'DHL');
 INSERT INTO tblCourier VALUES (2, 'UPS');
 INSERT INTO tblCourier VALUES (3, 'Royal Mail');
