@@ -513,7 +513,6 @@ Public Class SyncDevice
             If File.Exists(DestFile) Then File.Delete(DestFile)
             IO.File.Move(DestFile & ".tmp", DestFile)
         Catch Ex As Exception
-            WriteLog("- Error: " & Ex.Message)
             ThrowError(Ex.Message)
             Return False
         Finally
