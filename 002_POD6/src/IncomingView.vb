@@ -311,20 +311,20 @@ Public Class IncomingView
             NewRec.Courier = CourierTx.Text
             ' The combo index counts only the rows with a name, as Init filled the combo. The same
             ' holds for the package type, service level and location lookups below.
-            NewRec.CourierID = New DataView(Couriers, "Len(IsNull(CourierName, '')) > 0", "", DataViewRowState.CurrentRows).Item(CourierTx.SelectedIndex)("CourierID")
+            NewRec.CourierID = NamedRow(Couriers, "CourierName", CourierTx.SelectedIndex)("CourierID")
         End If
         If PackageTypeTx.SelectedIndex <> -1 Then
             NewRec.PackageType = PackageTypeTx.Text
-            NewRec.PackageTypeID = New DataView(PackageTypes, "Len(IsNull(PackageType, '')) > 0", "", DataViewRowState.CurrentRows).Item(PackageTypeTx.SelectedIndex)("PackageTypeID")
+            NewRec.PackageTypeID = NamedRow(PackageTypes, "PackageType", PackageTypeTx.SelectedIndex)("PackageTypeID")
         End If
 
         If ServiceLevelTx.SelectedIndex <> -1 Then
             NewRec.ServiceLevel = ServiceLevelTx.Text
-            NewRec.ServiceLevelID = New DataView(ServiceLevels, "Len(IsNull(ServiceLevelName, '')) > 0", "", DataViewRowState.CurrentRows).Item(ServiceLevelTx.SelectedIndex)("ServiceLevelID")
+            NewRec.ServiceLevelID = NamedRow(ServiceLevels, "ServiceLevelName", ServiceLevelTx.SelectedIndex)("ServiceLevelID")
         End If
         If RecvAt.SelectedIndex <> -1 Then
             NewRec.RectAt = RecvAt.Text
-            NewRec.RectAtID = New DataView(MRPS, "Len(IsNull(LocationName, '')) > 0", "", DataViewRowState.CurrentRows).Item(RecvAt.SelectedIndex)("LocationID")
+            NewRec.RectAtID = NamedRow(MRPS, "LocationName", RecvAt.SelectedIndex)("LocationID")
         End If
 
         If SenderTx.SelectedIndex <> -1 Then
@@ -346,6 +346,14 @@ Public Class IncomingView
             MsgBoxControllerExtender.MsgBox(Me.TopLevelControl, ex.Message, "Exception", Nothing, Nothing)
         End Try
         Return False
+    End Function
+
+    ''' <summary>
+    ''' The row behind a combo's index: Init lists only the rows whose NameColumn is not empty, in
+    ''' table order.
+    ''' </summary>
+    Private Shared Function NamedRow(ByVal Table As DataTable, ByVal NameColumn As String, ByVal Index As Integer) As DataRowView
+        Return New DataView(Table, "Len(IsNull([" & NameColumn & "], '')) > 0", "", DataViewRowState.CurrentRows).Item(Index)
     End Function
 
     Private Sub NextCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextCmd.Click

@@ -19,8 +19,6 @@ Class Screen
     Const SHFS_SHOWSTARTICON = &H10
     Const SHFS_HIDESTARTICON = &H20
 
-    Private Declare Function GetCapture Lib "coredll" () As IntPtr
-
 #End Region
 
     ''' <summary>

@@ -33,12 +33,8 @@ Friend Class Thread2
         Do
             Dim Due As ProcessThread = Nothing, HasDue As Boolean = False
             SyncLock Threads
-                Dim LastCount As Integer = Threads.Count - 1
                 For X As Integer = 0 To Threads.Count - 1
                     If hasDisposed = True Then Exit For
-                    If Not LastCount = Threads.Count - 1 Then
-                        Exit For
-                    End If
                     If Threads(X).Cancel = True Then
                         Threads.Remove(Threads(X))
                         RemoveV = True
@@ -55,9 +51,6 @@ Friend Class Thread2
             If hasDisposed Then Exit Do
             System.Threading.Thread.Sleep(100)
         Loop
-    End Sub
-    Private Sub NextProc()
-        ProcessManager()
     End Sub
     Public Sub ThreadComplete(ByVal Thread As ProcessThread)
         If Not hasDisposed Then

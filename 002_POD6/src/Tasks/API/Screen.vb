@@ -1,7 +1,6 @@
 Namespace Tasks.API
 Friend Class Screen
     Private Declare Function SHFullScreen Lib "aygshell.dll" (ByVal hwndRequester As IntPtr, ByVal dwState As Integer) As Integer
-    Private Declare Function GetCapture Lib "coredll" () As IntPtr
 
     Private Const SHFS_SHOWTASKBAR As Integer = &H1
     Private Const SHFS_HIDETASKBAR As Integer = &H2
