@@ -10,7 +10,7 @@ Friend Class Delegator
     Private TimeoutID As Integer
     Private AbortTimeoutID As Integer
     Private ThreadList As Collections.Specialized.ListDictionary
-    Private KeyN As Char
+    Private KeyPrefix As Char
     Private Structure TimeoutStructure
         Dim DelegateTimeout As TimeoutDelegate
         Dim DelegateMethod As SubDelegate
@@ -24,7 +24,7 @@ Friend Class Delegator
         TimeoutID = 0
         AbortTimeoutID = 0
         ThreadList = New Collections.Specialized.ListDictionary
-        KeyN = "A"c
+        KeyPrefix = "A"c
     End Sub
 
     Private Function RunTimeout(ByVal Struct As TimeoutStructure) As TimeoutStructure
@@ -53,7 +53,7 @@ Friend Class Delegator
                 .InvokeTarget = InvokeTarget
             End With
             SyncLock ThreadList
-                ThreadList.Add(KeyN & TimeoutID, Struct)
+                ThreadList.Add(KeyPrefix & TimeoutID, Struct)
             End SyncLock
             DTimeout.BeginInvoke(Struct, AddressOf CallbackTimeout, DTimeout)
             Return True
@@ -65,8 +65,8 @@ Friend Class Delegator
         Dim DTimeout As TimeoutDelegate = CType(result.AsyncState, TimeoutDelegate)
         Dim Struct As TimeoutStructure = CType(DTimeout.EndInvoke(result), TimeoutStructure)
         SyncLock ThreadList
-            If Not ThreadList.Contains(KeyN & Struct.TimeoutID) Then Exit Sub
-            ThreadList.Remove(KeyN & Struct.TimeoutID)
+            If Not ThreadList.Contains(KeyPrefix & Struct.TimeoutID) Then Exit Sub
+            ThreadList.Remove(KeyPrefix & Struct.TimeoutID)
         End SyncLock
         Try
             If IsNothing(Struct.InvokeTarget) Then

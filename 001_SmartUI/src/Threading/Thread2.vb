@@ -18,7 +18,7 @@ Friend Class Thread2
     Private hasDisposed As Boolean
     Public Threads As New List(Of ProcessThread)
     Private WithEvents InvokeCaller As Windows.Forms.Control
-    Private TThreadIndex As Long
+    Private NextThreadIndex As Long
     Public Sub New(ByVal _InvokeCaller As Windows.Forms.Control)
         InvokeCaller = _InvokeCaller
         Manager = New System.Threading.Thread(AddressOf ProcessManager)
@@ -29,7 +29,6 @@ Friend Class Thread2
     ''' once. The list is locked while a pass reads it, and unlocked for the call.
     ''' </summary>
     Public Sub ProcessManager()
-        Dim RemoveV As Boolean
         Do
             Dim Due As ProcessThread = Nothing, HasDue As Boolean = False
             SyncLock Threads
@@ -37,7 +36,6 @@ Friend Class Thread2
                     If hasDisposed = True Then Exit For
                     If Threads(X).Cancel = True Then
                         Threads.Remove(Threads(X))
-                        RemoveV = True
                         Exit For
                     End If
                     If Not Threads(X).Ticks > DateTime.Now.Ticks Then
@@ -57,7 +55,7 @@ Friend Class Thread2
             Try
                 InvokeCaller.Invoke(Thread.TargetDelegate, Thread.Param)
             Catch ex As Exception
-                If InStr(ex.Message.ToString, "Cannot access a disposed") > 0 Then
+                If InStr(ex.Message, "Cannot access a disposed") > 0 Then
                     CancelTimers()
                     Exit Sub
                 Else
@@ -74,7 +72,7 @@ Friend Class Thread2
     End Sub
     Public Event ProcessError(ByVal Sender As Thread2, ByVal Message As String, ByVal ProcErr As ProcessException)
     Private Sub ExceptionRaised(ByVal ProcErr As ProcessException)
-        Dim strMsg As String = ProcErr.Thread.TargetDelegate.ToString & Chr(13) & Chr(10) & ProcErr.Ex.Message
+        Dim strMsg As String = ProcErr.Thread.TargetDelegate.ToString & vbCrLf & ProcErr.Ex.Message
         RaiseEvent ProcessError(Me, strMsg, ProcErr)
     End Sub
  
@@ -92,7 +90,7 @@ Friend Class Thread2
     Public Sub setTimeout(ByVal TargetDelegate As CallBackDelegate, ByVal Param As Object, ByVal Milliseconds As Double)
         Dim ProcessThread As New ProcessThread
         With ProcessThread
-            .ThreadIndex = TThreadIndex
+            .ThreadIndex = NextThreadIndex
             .TargetDelegate = TargetDelegate
             .Param = Param
             .Ticks = DateTime.Now.AddMilliseconds(Milliseconds).Ticks
@@ -100,7 +98,7 @@ Friend Class Thread2
         SyncLock Threads
             Threads.Add(ProcessThread)
         End SyncLock
-        TThreadIndex += 1
+        NextThreadIndex += 1
     End Sub
 
 End Class
