@@ -174,9 +174,8 @@ Class AdapterInfo
         If 0 = ret Then
             Dim ai As IP_ADAPTER_INFO
             ai = New IP_ADAPTER_INFO(p, 0)
-            Do While (Not (ai) Is Nothing)
+            Do While ai IsNot Nothing
 
-                Dim dasURL As IP_ADDR_STRING = ai.IpAddressList
                 Dim macStr As String = ai.Address(0).ToString("X2", CultureInfo.InvariantCulture) + ":" + _
                 ai.Address(1).ToString("X2", CultureInfo.InvariantCulture) + ":" + _
                 ai.Address(2).ToString("X2", CultureInfo.InvariantCulture) + ":" + _
@@ -184,7 +183,7 @@ Class AdapterInfo
                 ai.Address(4).ToString("X2", CultureInfo.InvariantCulture) + ":" + _
                 ai.Address(5).ToString("X2", CultureInfo.InvariantCulture)
                 ' An adapter with no current address shows none.
-                MessageBox.Show(ai.Index & (" @MAC=" & (macStr & (" " & If(IsNothing(ai.CurrentIpAddress), String.Empty, ai.CurrentIpAddress.IpAddress.String)))))
+                MessageBox.Show(ai.Index & " @MAC=" & macStr & " " & If(IsNothing(ai.CurrentIpAddress), String.Empty, ai.CurrentIpAddress.IpAddress.String))
 
                 ' Next follows a pointer into the buffer at p, so the whole chain must be walked
                 ' before the LocalFree below.
