@@ -10,11 +10,11 @@ Namespace Drawing
 
 #Region "SharedGraphics"
     ''' <summary>
-    ''' State shared by every Graphics instance. HdcCache maps a resource name to either an IImage
+    ''' State shared by every Graphics instance. ImageCache maps a resource name to either an IImage
     ''' or a Bitmap, depending on GDICompatability at load time.
     ''' </summary>
     Module SharedGraphics
-        Public HdcCache As New Collections.Specialized.ListDictionary
+        Public ImageCache As New Collections.Specialized.ListDictionary
         ''' <summary>
         ''' While True, LoadPng caches Bitmaps and DrawPng reads entries as Bitmaps. Entries cached
         ''' under the other setting fail the cast in DrawPng and draw nothing.
@@ -184,9 +184,9 @@ Namespace Drawing
         ''' </summary>
         Shared Sub LoadPng(ByVal ResourceName As String, Optional ByVal NamespaceStr As String = "", Optional ByVal Reload As Boolean = False)
             Reload = True
-            If HdcCache.Contains(ResourceName) Then
+            If ImageCache.Contains(ResourceName) Then
                 If Reload = True Then
-                    HdcCache.Remove(ResourceName)
+                    ImageCache.Remove(ResourceName)
                 Else
                     Exit Sub
                 End If
@@ -211,7 +211,7 @@ Namespace Drawing
                     ReDim imgBuffer(CInt(resx.Length) - 1)
                     resx.Read(imgBuffer, 0, imgBuffer.Length)
                     factory.CreateImageFromBuffer(imgBuffer, imgBuffer.Length, BufferDisposalFlag.BufferDisposalFlagNone, img)
-                    HdcCache.Add(ResourceName, img)
+                    ImageCache.Add(ResourceName, img)
                 Catch ex As Exception
                     ' This applies to every later load and draw in the process, not just this
                     ' image.
@@ -223,7 +223,7 @@ GDICompat:
                 ' The imaging attempt may have read the stream to its end.
                 resx.Position = 0
                 Dim ResxImage As New Bitmap(resx)
-                HdcCache.Add(ResourceName, ResxImage)
+                ImageCache.Add(ResourceName, ResxImage)
             End If
         End Sub
 #End Region
@@ -242,7 +242,7 @@ GDICompat:
         Sub DrawPng(ByVal ResourceName As String, ByVal Dest As Rectangle)
             On Error GoTo DrawFailed
             If GDICompatability = False Then
-                Dim ResourceImage As IImage = HdcCache.Item(ResourceName)
+                Dim ResourceImage As IImage = ImageCache.Item(ResourceName)
                 Dim hdc As IntPtr = Gfx.GetHdc
 
                 On Error Resume Next
@@ -252,7 +252,7 @@ GDICompat:
                 ResourceImage.Draw(hdc, New Rectangle(Dest.X, Dest.Y, Dest.X + Dest.Width, Dest.Y + Dest.Height), IntPtr.Zero)
                 Gfx.ReleaseHdc(hdc)
             Else
-                Dim ResourceImage As Bitmap = HdcCache.Item(ResourceName)
+                Dim ResourceImage As Bitmap = ImageCache.Item(ResourceName)
                 Dim ImageAttr As New ImageAttributes
                 ' The top-left pixel's color is treated as transparent, so the image background
                 ' must use that color in that corner.
