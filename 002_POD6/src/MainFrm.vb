@@ -41,21 +41,20 @@ Public Class MainFrm
     End Sub
     Private Sub DrawMenu()
         MenuView1.Items.Clear()
-        Dim TotalIncoming As Integer = 0
-        Dim Attachments() As String
-        Dim AttachmentCount As Integer = 0
+        Dim PendingCount As Integer = 0
+        Dim Files() As String
         Dim Msg As String
         Try
             ' The pending count is the number of files in Transactions plus the number in
             ' Paths.Attachments. A folder that cannot be read adds zero. For example, 3
             ' transactions and 2 attachments show "Pending: 5" and turn the status bar red.
-            Attachments = IO.Directory.GetFiles(Paths.Transactions)
-            TotalIncoming = Attachments.Length
+            Files = IO.Directory.GetFiles(Paths.Transactions)
+            PendingCount = Files.Length
         Catch ex As Exception
         End Try
         Try
-            Attachments = IO.Directory.GetFiles(Paths.Attachments)
-            TotalIncoming += Attachments.Length
+            Files = IO.Directory.GetFiles(Paths.Attachments)
+            PendingCount += Files.Length
         Catch ex As Exception
         End Try
         ' Level 0 is the top menu and level 1 is the Postman submenu. "Postman" enters level 1 and
@@ -75,14 +74,14 @@ Public Class MainFrm
                     MenuView1.Items.Add("Collections", My.Resources.OmniDesigner_Collect)
                 End If
                 MenuView1.Items.Add("Transfers", My.Resources.OmniDesigner_Transfer)
-                MenuView1.Items.Add("Sync Device", RenderBitCount(My.Resources.OmniDesigner_SyncDevice, TotalIncoming))
+                MenuView1.Items.Add("Sync Device", RenderBitCount(My.Resources.OmniDesigner_SyncDevice, PendingCount))
                 MenuView1.Items.Add("Quick Sync", My.Resources.OmniDesigner_SyncDevice)
                 MenuView1.Items.Add("Logout", My.Resources.OmniDesigner_Logoff)
                 MenuView1.Items.Add("Damages", My.Resources.OmniDesigner_Damage)
 
             Else
                 MenuView1.Items.Add("Login", My.Resources.OmniDesigner_Logon)
-                MenuView1.Items.Add("Sync Device", RenderBitCount(My.Resources.OmniDesigner_SyncDevice, TotalIncoming))
+                MenuView1.Items.Add("Sync Device", RenderBitCount(My.Resources.OmniDesigner_SyncDevice, PendingCount))
                 MenuView1.Items.Add("Quick Sync", My.Resources.OmniDesigner_SyncDevice)
                 MenuView1.Items.Add("Exit", My.Resources.OmniDesigner_Exit)
                 MenuView1.Items.Add("Settings", My.Resources.OmniDesigner_Settings)
@@ -99,7 +98,7 @@ Public Class MainFrm
 
         End If
 
-        If TotalIncoming > 0 Then
+        If PendingCount > 0 Then
             Panel2.BackColor = Color.Red
         Else
             Panel2.BackColor = Color.Blue
@@ -114,7 +113,7 @@ Public Class MainFrm
             Else
                 Msg &= "[Not logged In]" & vbCrLf
             End If
-            Msg &= "Pending: " & TotalIncoming
+            Msg &= "Pending: " & PendingCount
         Else
             If Len(CurrentUser.Username) > 0 Then
                 Msg &= "[" & CurrentUser.PersonName & "]" & vbCrLf
@@ -122,7 +121,7 @@ Public Class MainFrm
                 Msg &= "[Not logged In]" & vbCrLf
             End If
             Dim LastSync As New Date(Config.LastSync)
-            Msg &= "Pending: " & TotalIncoming & ", Sync: " & FormatDateTime(LastSync, DateFormat.ShortDate) & " " & FormatDateTime(LastSync, DateFormat.ShortTime)
+            Msg &= "Pending: " & PendingCount & ", Sync: " & FormatDateTime(LastSync, DateFormat.ShortDate) & " " & FormatDateTime(LastSync, DateFormat.ShortTime)
         End If
         StatusTx.Text = Msg
 
@@ -158,7 +157,7 @@ Public Class MainFrm
             Case "Transfers"
                 StartTransfers()
             Case "Allocate"
-                StartTransfers2()
+                StartAllocate()
             Case "Damages"
                 StartDamage()
             Case "Login"
@@ -342,7 +341,7 @@ Public Class MainFrm
 #End Region
 
 #Region " Starters "
-    Public Sub StartTransfers2()
+    Public Sub StartAllocate()
         Dim Form As New TransfersView
         AddHandler Form.Disposed, AddressOf ChildDisposal
         AddHandler Form.RaiseSync, AddressOf RaiseSync

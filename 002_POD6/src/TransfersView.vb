@@ -130,7 +130,7 @@ Public Class TransfersView
                     Case "Next Batch"
                         'Next batch
                         _TransitID = String.Empty
-                        MainFrm.StartTransfers2()
+                        MainFrm.StartAllocate()
                         ' The view is disposed only when the save succeeded. Otherwise it stays
                         ' open after SaveTransaction's error message.
                         If SaveTransaction() Then Me.Dispose()
