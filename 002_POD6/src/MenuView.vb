@@ -187,9 +187,9 @@ Public Class MenuView
                 Gfx.DrawImage(V6_Item.Img, Dest, Src, Drawing.GraphicsUnit.Pixel)
 
                 ' V6 Label
-                Dim Position As Drawing.SizeF = Gfx.MeasureString(Me.Items.MenuItems.Item(i).Text, Me.Font)
+                Dim TextSize As Drawing.SizeF = Gfx.MeasureString(Me.Items.MenuItems.Item(i).Text, Me.Font)
                 ' Centres the caption under the tile, 10 pixels below it.
-                Dim x As Integer = beta + ((Bound / 2) - (Position.Width / 2))
+                Dim x As Integer = beta + ((Bound / 2) - (TextSize.Width / 2))
                 Dim y2 = y + Bound + 10
                 Gfx.DrawString(Me.Items.MenuItems.Item(i).Text, Me.Font, New SolidBrush(Drawing.Color.White), x, y2)
 
@@ -228,12 +228,8 @@ Public Class MenuView
 
                 Dim Cache As Bitmap = DirectCast(Me.Items.MenuItems.Item(i).Img.Clone, Bitmap)
                 Dim G As Graphics = Graphics.FromImage(Cache)
-                Dim X1 As Integer = 0
-                Dim Y1 As Integer = 0
-                Dim x111 As Integer = Cache.Width
-                Dim y111 As Integer = Cache.Height
                 ' Transparent means the copy is not cleared, so the glow lands on top of the icon.
-                PDA.Drawing.Graphics.DrawPNG(Paths.ApplicationPath & "Resources\POD5_IconGlow.png", Cache, X1, Y1, x111, y111, Color.Transparent)
+                PDA.Drawing.Graphics.DrawPNG(Paths.ApplicationPath & "Resources\POD5_IconGlow.png", Cache, 0, 0, Cache.Width, Cache.Height, Color.Transparent)
 
                 Gfx.DrawImage(Cache, Me.Items.MenuItems.Item(i).Dest, New Rectangle(0, 0, Me.Items.MenuItems.Item(i).Img.Width, Me.Items.MenuItems.Item(i).Img.Height), Drawing.GraphicsUnit.Pixel)
 

@@ -27,9 +27,9 @@ Public Shared Function PlaySound(ByVal szSound As String, _
     Public Shared Sub Play(ByVal fileName As String)
 
         Try
-            ' 131072 is SND_FILENAME, so fileName is a file path. Without SND_ASYNC the call
+            ' SND_FILENAME: fileName is a file path. Without SND_ASYNC the call
             ' blocks until playback ends. Exceptions are swallowed.
-            PlaySound(fileName, IntPtr.Zero, 131072)
+            PlaySound(fileName, IntPtr.Zero, PlaySoundFlags.SND_FILENAME)
         Catch ex As Exception
 
         End Try
