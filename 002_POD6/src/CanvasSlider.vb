@@ -47,13 +47,13 @@ Partial Public Class CanvasSlider
     End Sub
 
 
-    Private Sub me_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseDown
+    Private Sub PB_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseDown
         ' A press is where a tap or drag starts: MouseMove and MouseUp measure from here.
         StartPoint = New Point(e.X, e.Y)
         StartY = CurrentY
     End Sub
 
-    Private Sub me_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseMove
+    Private Sub PB_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseMove
         ' A touch screen reports moves only while pressed; a mouse reports them while hovering too.
         If e.Button = MouseButtons.None Then Exit Sub
 
@@ -70,7 +70,7 @@ Partial Public Class CanvasSlider
 
     End Sub
 
-    Private Sub me_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseUp
+    Private Sub PB_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PB.MouseUp
 
         Dim NewY As Integer
         If StartPoint.Y > e.Y Then

@@ -22,7 +22,7 @@ Public Class Clock
             V = Value
         End Set
     End Property
-    Private Sub Battery_DrawGraphic() Handles Me.DrawGraphic
+    Private Sub Clock_DrawGraphic() Handles Me.DrawGraphic
         If Value = String.Empty Then Exit Sub
 
         ' Width resets to 40 on every draw and then grows to fit wider text.
@@ -37,13 +37,11 @@ Public Class Clock
         If s.Width > Me.Width Then Me.Width = s.Width + pY
         ' Right-aligns the clock with a 10 px overhang past the client edge. On a 240x294 work
         ' area it sits flush.
-        Me.Left = CInt(CType(Me.Owner, Form).ClientRectangle.Width() - Me.Width + 10)
+        Me.Left = Me.Owner.ClientRectangle.Width() - Me.Width + 10
 
-        Dim xx As String = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width & "x" & System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height()
-
-        Select Case xx
+        Select Case System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Width & "x" & System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height()
             Case "240x294"
-                Me.Left = CInt(CType(Me.Owner, Form).ClientRectangle.Width() - Me.Width)
+                Me.Left = Me.Owner.ClientRectangle.Width() - Me.Width
         End Select
 
         G.DrawString(Value, Me.Font, New SolidBrush(Color.White), Me.Left + pX, Me.Top + pY)

@@ -27,7 +27,7 @@ Public Class Internet
         End Set
     End Property
 
-    Private Sub Battery_DrawGraphic() Handles Me.DrawGraphic
+    Private Sub Internet_DrawGraphic() Handles Me.DrawGraphic
         If Value = String.Empty Then Exit Sub
 
         If Len(Value) = 0 Then Exit Sub
@@ -41,7 +41,7 @@ Public Class Internet
 
         ' Left is recomputed on every draw to centre the text across the client width, which
         ' overrides any caller position. For example, width 240 and text 60 wide give 90.
-        Me.Left = CInt((CType(Me.Owner, Form).ClientRectangle.Width() / 2) - (s.Width / 2))
+        Me.Left = CInt((Me.Owner.ClientRectangle.Width() / 2) - (s.Width / 2))
 
         If Value = "ONLINE" Then
             G.DrawString(Value, Me.Font, New SolidBrush(Color.White), Me.Left + pX, Me.Top + pY)

@@ -10,7 +10,7 @@ Public Class EventWatcher
 
     Public Event CurrentStateChanged(ByVal State As CurrentState)
     Private _State As New CurrentState
-    Private Seconds As Integer
+    Private Cycles As Integer
     Private HasInit As Boolean
 	Private MngInboxCount As Integer
 
@@ -68,7 +68,7 @@ Public Class EventWatcher
     ''' on every cycle until the first raise.
     ''' </summary>
     Private Sub EventWatcher_InThread(ByVal Sender As System.Windows.Forms.Control, ByVal Thread As POD6.Tasks.Threads.ThreadCycle) Handles Me.InThread
-        Seconds += 1
+        Cycles += 1
 
         Dim nSignal As Integer
         Dim nLevel As Integer
@@ -94,7 +94,7 @@ Public Class EventWatcher
             bRaised = True
         End If
 
-        If Seconds >= 2 Or HasInit = False Then
+        If Cycles >= 2 Or HasInit = False Then
             nSignal = GetSignal()
             If State.Signal <> nSignal Then
                 State.Signal = nSignal
@@ -120,8 +120,8 @@ Public Class EventWatcher
             End If
         End If
 
-        If Seconds = 2 Then
-            Seconds = 0
+        If Cycles = 2 Then
+            Cycles = 0
         End If
 
         If bRaised Then
