@@ -203,7 +203,7 @@ Public Class FileArchive
         FSA.Position = 0
         FSA.SetLength(0)
 
-        Dim PrevPath As String = String.Empty
+        Dim EntryDir As String = String.Empty
         For Each SourceFile As String In Files
             Try
                 ' A file that fails to open is skipped and gets no index entry. Data and index
@@ -219,12 +219,12 @@ Public Class FileArchive
                 FS.Close() : FS.Dispose() : FS = Nothing
 
 
-                PrevPath = Mid(SourceFile, 1, Len(SourceFile) - Len(Path.GetFileName(SourceFile)))
-                PrevPath = Mid(PrevPath, Len(RootPath))
+                EntryDir = Mid(SourceFile, 1, Len(SourceFile) - Len(Path.GetFileName(SourceFile)))
+                EntryDir = Mid(EntryDir, Len(RootPath))
 
                 ' '|' and '#' delimit the index, so file names must not contain them. ASCII
                 ' turns non-ASCII characters into '?'.
-                Data = Text.Encoding.ASCII.GetBytes(PrevPath & Path.GetFileName(SourceFile) + "|" + CStr(Size) + "#")
+                Data = Text.Encoding.ASCII.GetBytes(EntryDir & Path.GetFileName(SourceFile) + "|" + CStr(Size) + "#")
                 MS.Write(Data, 0, Data.Length)
 
             Catch ex As Exception
@@ -238,7 +238,7 @@ Public Class FileArchive
 
         'compress the file index
         FSA = File.Open(Filename, FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
-        Dim GZSize As Integer = CInt(MS.Length)
+        Dim IndexSize As Integer = CInt(MS.Length)
         FSA.Position = FSA.Length
         ' The index is appended after the gzip data uncompressed. TransferStream rewinds MS,
         ' whose position sits at its end after the writes.
@@ -246,7 +246,7 @@ Public Class FileArchive
 
 
         ' Padded with zero bytes to EndBlockSize, so the index length must fit in 8 digits.
-        Data = Text.Encoding.ASCII.GetBytes(CStr(GZSize))
+        Data = Text.Encoding.ASCII.GetBytes(CStr(IndexSize))
         ReDim Preserve Data(EndBlockSize - 1)
         FSA.Position = FSA.Length
         FSA.Write(Data, 0, Data.Length)
@@ -267,12 +267,12 @@ Public Class FileArchive
         FSA.Position = FSA.Length - EndBlockSize
         FSA.Read(Data, 0, Data.Length)
 
-        Dim BlockSize As Integer = Integer.Parse(Encoding.ASCII.GetString(Data, 0, Data.Length))
+        Dim IndexSize As Integer = Integer.Parse(Encoding.ASCII.GetString(Data, 0, Data.Length))
 
-        FSA.Position = FSA.Length - (BlockSize + EndBlockSize)
-        Data = New Byte(BlockSize - 1) {}
+        FSA.Position = FSA.Length - (IndexSize + EndBlockSize)
+        Data = New Byte(IndexSize - 1) {}
         FSA.Read(Data, 0, Data.Length)
-        Dim R As String = Encoding.ASCII.GetString(Data, 0, Data.Length)
+        Dim Index As String = Encoding.ASCII.GetString(Data, 0, Data.Length)
 
         FSA.Position = 0
         ' The decompressor reads sequentially, so entries must be consumed in index order,
@@ -284,7 +284,7 @@ Public Class FileArchive
 
         Dim SubFile As String
         Dim SubFilename As String, SubSize As Integer
-        For Each SubFile In R.Split("#"c)
+        For Each SubFile In Index.Split("#"c)
             If Len(SubFile) > 0 Then
                 SubFilename = SubFile.Split("|"c)(0)
                 SubSize = Integer.Parse(SubFile.Split("|"c)(1))

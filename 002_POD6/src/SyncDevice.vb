@@ -21,7 +21,7 @@ Public Class SyncDevice
             'Extract the update size
             Dim NewUpdateSize As Long = Long.Parse(NewUpdate.Split("|"c)(0))
 
-            Dim VersionID As String = Replace(NewUpdate.Split("|"c)(1), Chr(10), String.Empty)
+            Dim VersionID As String = Replace(NewUpdate.Split("|"c)(1), vbLf, String.Empty)
 
             'Check for updates
             If NewUpdateSize > 0 And VersionID <> Globals.Version Then
@@ -216,7 +216,7 @@ Public Class SyncDevice
                 If Not IsDisposed Then
                     Me.Invoke(Del, New Object() {Status, I, T})
                 End If
-            Catch XD As Exception
+            Catch ex As Exception
 
             End Try
         Else
@@ -379,17 +379,17 @@ Public Class SyncDevice
 
     Public Shared Function Load(ByVal oTable As DataTable) As service.Location()
 
-        Dim QueryCache As New List(Of service.Location)
+        Dim Locations As New List(Of service.Location)
         For Each oRow As DataRow In oTable.Rows
             Dim oItem As New service.Location
             With oItem
-                If Not IsDBNull(oRow.Item("LocationID")) Then .LocationID = (oRow.Item("LocationID"))
-                If Not IsDBNull(oRow.Item("FullPath")) Then .FullPath = (oRow.Item("FullPath"))
-                If Not IsDBNull(oRow.Item("LocationName")) Then .LocationName = (oRow.Item("LocationName"))
-                If Not IsDBNull(oRow.Item("LocationType")) Then .LocationType = (oRow.Item("LocationType"))
-                If Not IsDBNull(oRow.Item("ParentID")) Then .ParentID = (oRow.Item("ParentID")) Else .ParentID = 0
-                If Not IsDBNull(oRow.Item("OfficeID")) Then .OfficeID = (oRow.Item("OfficeID")) Else .OfficeID = 0
-                If Not IsDBNull(oRow.Item("Map")) Then .Map = (oRow.Item("Map"))
+                If Not IsDBNull(oRow.Item("LocationID")) Then .LocationID = oRow.Item("LocationID")
+                If Not IsDBNull(oRow.Item("FullPath")) Then .FullPath = oRow.Item("FullPath")
+                If Not IsDBNull(oRow.Item("LocationName")) Then .LocationName = oRow.Item("LocationName")
+                If Not IsDBNull(oRow.Item("LocationType")) Then .LocationType = oRow.Item("LocationType")
+                If Not IsDBNull(oRow.Item("ParentID")) Then .ParentID = oRow.Item("ParentID") Else .ParentID = 0
+                If Not IsDBNull(oRow.Item("OfficeID")) Then .OfficeID = oRow.Item("OfficeID") Else .OfficeID = 0
+                If Not IsDBNull(oRow.Item("Map")) Then .Map = oRow.Item("Map")
                 Try
                     If Not IsDBNull(oRow.Item("UserID")) Then .UserID = oRow.Item("UserID") & ""
                 Catch ex As Exception
@@ -397,9 +397,9 @@ Public Class SyncDevice
                 End Try
 
             End With
-            QueryCache.Add(oItem)
+            Locations.Add(oItem)
         Next
-        Return QueryCache.ToArray
+        Return Locations.ToArray
     End Function
 
     Private Function GetBarcodeLocations() As Boolean
@@ -539,8 +539,8 @@ Public Class SyncDevice
     End Sub
 
     Private Function SyncDataBase() As Boolean
-        Dim DownloadToFile As String = Replace(UCase(Globals.Config.ServiceURL), "SERVICE.ASMX", "default.aspx?Cmd=GetDatabase&CustomerID=" & Globals.CustomerID)
-        Return DownloadFileWithState(0, DownloadToFile, Paths.DatabasePath)
+        Dim DatabaseUrl As String = Replace(UCase(Globals.Config.ServiceURL), "SERVICE.ASMX", "default.aspx?Cmd=GetDatabase&CustomerID=" & Globals.CustomerID)
+        Return DownloadFileWithState(0, DatabaseUrl, Paths.DatabasePath)
     End Function
 
     Private Function SyncArchive() As Boolean
