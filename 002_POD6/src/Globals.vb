@@ -13,13 +13,10 @@ Public Class Globals
     Public Shared Property CurrentFileID() As String
         Get
             Try
-                Dim j As New SerialBase(Of Object)
+                Dim SerializationHelper As New SerialBase(Of Object)
                 Dim Data() As Byte
-                Data = j.ReadAllBytes(Paths.FileID)
-                Dim Str As String
-                Str = System.Text.Encoding.ASCII.GetString(Data, 0, Data.Length)
-
-                Return Str
+                Data = SerializationHelper.ReadAllBytes(Paths.FileID)
+                Return System.Text.Encoding.ASCII.GetString(Data, 0, Data.Length)
             Catch Ex As Exception
                 Return Guid.NewGuid.ToString
 
@@ -32,8 +29,8 @@ Public Class Globals
                 Dim Data() As Byte
                 Data = System.Text.Encoding.ASCII.GetBytes(value)
 
-                Dim j As New SerialBase(Of Object)
-                j.WriteAllBytes(Paths.FileID, Data)
+                Dim SerializationHelper As New SerialBase(Of Object)
+                SerializationHelper.WriteAllBytes(Paths.FileID, Data)
             Catch Ex As Exception
 
             End Try
@@ -52,13 +49,10 @@ Public Class Globals
     Public Shared Property CustomerID() As String
         Get
             Try
-                Dim j As New SerialBase(Of Object)
+                Dim SerializationHelper As New SerialBase(Of Object)
                 Dim Data() As Byte
-                Data = j.ReadAllBytes(Paths.Config)
-                Dim Str As String
-                Str = System.Text.Encoding.ASCII.GetString(Data, 0, Data.Length)
-
-                Return Str
+                Data = SerializationHelper.ReadAllBytes(Paths.Config)
+                Return System.Text.Encoding.ASCII.GetString(Data, 0, Data.Length)
             Catch Ex As Exception
                 Return String.Empty
             End Try
@@ -69,8 +63,8 @@ Public Class Globals
                 Dim Data() As Byte
                 Data = System.Text.Encoding.ASCII.GetBytes(value)
 
-                Dim j As New SerialBase(Of Object)
-                j.WriteAllBytes(Paths.Config, Data)
+                Dim SerializationHelper As New SerialBase(Of Object)
+                SerializationHelper.WriteAllBytes(Paths.Config, Data)
             Catch Ex As Exception
 
             End Try
@@ -96,7 +90,7 @@ Public Class Globals
                     Config = New Configuration
                 End If
 
-            Catch etc As Exception
+            Catch ex As Exception
                 Config = New Configuration
             End Try
 
@@ -116,7 +110,7 @@ Public Class Globals
         Try
             Config.Save(P)
 
-        Catch etc As Exception
+        Catch ex As Exception
 
         End Try
     End Sub
@@ -138,21 +132,20 @@ Public Class Globals
                 Dim P As String
 
                 P = T.ToString.Split("/"c)(2).Split(" "c)(0)
-                Dday = Integer.Parse(P)
+                DYear = Integer.Parse(P)
 
                 P = T.ToString.Split("/"c)(1)
                 DMon = Integer.Parse(P)
 
                 P = T.ToString.Split("/"c)(0)
-                DYear = Integer.Parse(P)
+                Dday = Integer.Parse(P)
 
                 P = T.ToString.Split(" "c)(1)
                 DHour = Integer.Parse(P.Split(":"c)(0))
                 DMin = Integer.Parse(T.ToString.Split(":"c)(1))
                 DSec = Integer.Parse(T.ToString.Split(":"c)(2))
 
-                Dim OUT As New Date(Dday, DMon, DYear, DHour, DMin, DSec)
-                Return OUT
+                Return New Date(DYear, DMon, Dday, DHour, DMin, DSec)
         End Select
 
     End Function
@@ -266,15 +259,13 @@ Public Class Paths
     ''' </summary>
     Public Shared ReadOnly Property Config() As String
         Get
-            Dim Path As String = ApplicationPath & "Config.txt"
-            Return Path
+            Return ApplicationPath & "Config.txt"
         End Get
     End Property
 
     Public Shared ReadOnly Property FileID() As String
         Get
-            Dim Path As String = ApplicationPath & "FileID.txt"
-            Return Path
+            Return ApplicationPath & "FileID.txt"
         End Get
     End Property
 
@@ -302,8 +293,7 @@ Public Class Paths
     End Property
     Public Shared ReadOnly Property IncomingDS() As String
         Get
-            Dim Path As String = ApplicationPath & "IncomingDS.xml"
-            Return Path
+            Return ApplicationPath & "IncomingDS.xml"
         End Get
     End Property
     Public Shared ReadOnly Property Attachments() As String
