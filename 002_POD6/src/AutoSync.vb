@@ -119,23 +119,21 @@ Public Class AutoSync
         ' next sync.
         InitNetwork()
    
-        Dim b As byte() 
-        Dim ser As New SerialBase(Of Object)
+        Dim Data As Byte() 
+        Dim SerializationHelper As New SerialBase(Of Object)
         Dim files As New List(Of String) 
         ' Paths.Transactions is joined without a separator, so it must end with one.
         files.Add(Paths.Transactions + "Transfers.xml")
         files.Add(Paths.Transactions + "Damages.xml")
         files.Add(Paths.Transactions + "Deliveries.xml")
         files.Add(Paths.Transactions + "Collections.xml")
-        Dim count As Integer = 0 
         For Each f As String In files
-            count += 1
             If File.Exists(f) Then
                 Try
-                    b = ser.ReadAllBytes(f)
+                    Data = SerializationHelper.ReadAllBytes(f)
                     ' A file is deleted only after the service reports success. Otherwise it stays
                     ' and is sent again next pass.
-                    If wService.TransferXml2(System.IO.Path.GetFileNameWithoutExtension(f), Globals.CurrentFileID, b, Globals.CustomerID).Result = True Then
+                    If wService.TransferXml2(System.IO.Path.GetFileNameWithoutExtension(f), Globals.CurrentFileID, Data, Globals.CustomerID).Result = True Then
                         File.Delete(f)
                     End If
                 Catch ex As Exception

@@ -56,7 +56,7 @@ Public Class SecurityUtils
 
             If bEncrypt Then
                 For nKeyOffset = 1 To Len(sWork)
-                    sTemp = Hex(AscW(CStr(Mid(sWork, nKeyOffset, 1))))
+                    sTemp = Hex(AscW(Mid(sWork, nKeyOffset, 1)))
                     ' Pads single-digit codes so every character takes two hex digits, which the
                     ' decrypt loop reads in pairs.
                     If Len(sTemp) = 1 Then sTemp = "0" + sTemp
@@ -86,16 +86,16 @@ Public Class SecurityUtils
             Return sMessage
         Else
             For nStringOffset = 1 To Len(sMessage)
-                sKeyOffset = CStr(Mid(sKey, nKeyOffset, 1))
+                sKeyOffset = Mid(sKey, nKeyOffset, 1)
                 ' Mid past the end yields an empty string, which restarts the key at its first
                 ' character.
                 If Len(sKeyOffset) = 0 Then
                     nKeyOffset = 1
-                    sKeyOffset = CStr(Mid(sKey, nKeyOffset, 1))
+                    sKeyOffset = Mid(sKey, nKeyOffset, 1)
                 Else
                     nKeyOffset += 1
                 End If
-                sTemp = CStr(ChrW(AscW(CStr(Mid(sMessage, nStringOffset, 1))) Xor AscW(CStr(sKeyOffset))))
+                sTemp = ChrW(AscW(Mid(sMessage, nStringOffset, 1)) Xor AscW(sKeyOffset))
                 sResult += sTemp
             Next
             Return sResult
