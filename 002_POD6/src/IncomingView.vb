@@ -250,7 +250,7 @@ Public Class IncomingView
     End Sub
 
 
-    Private Sub CancelCmd_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelCmd.Click
+    Private Sub CancelCmd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelCmd.Click
         If CurrentIndex = 0 Then
             Me.Dispose()
             Exit Sub
@@ -295,18 +295,18 @@ Public Class IncomingView
         End If
         NewRec.Remarks = TextBox1.Text
 
-        Dim dv1 As DataTable
-        dv1 = NewRecipients.DefaultView.ToTable()
+        Dim RecipientTable As DataTable
+        RecipientTable = NewRecipients.DefaultView.ToTable()
         ' CurrentRowIndex counts rows of the filtered view. ToTable with the same RowFilter gives
         ' the grid's row order. tblRecipient is then queried again by RecipientID to get columns
         ' the cache lacks, such as Tenant.
-        dv1 = Database.SQLiteInterop.ExecuteReader(Paths.DatabasePath, "select * from tblRecipient where RecipientID=" & dv1.Rows(CurrentRowIndex)("RecipientID"))
-        NewRec.RecipientID = dv1.Rows(0)("RecipientID")
+        RecipientTable = Database.SQLiteInterop.ExecuteReader(Paths.DatabasePath, "select * from tblRecipient where RecipientID=" & RecipientTable.Rows(CurrentRowIndex)("RecipientID"))
+        NewRec.RecipientID = RecipientTable.Rows(0)("RecipientID")
 
-        NewRec.RecipientName = dv1.Rows(0)("FirstName") & " " & dv1.Rows(0)("LastName")
-        NewRec.RecipientLocation = dv1.Rows(0)("Location")
-        NewRec.Tenant = dv1.Rows(0)("Tenant") & ""
-        NewRec.RecipientLocationCode = dv1.Rows(0)("LocationCode") & ""
+        NewRec.RecipientName = RecipientTable.Rows(0)("FirstName") & " " & RecipientTable.Rows(0)("LastName")
+        NewRec.RecipientLocation = RecipientTable.Rows(0)("Location")
+        NewRec.Tenant = RecipientTable.Rows(0)("Tenant") & ""
+        NewRec.RecipientLocationCode = RecipientTable.Rows(0)("LocationCode") & ""
         If CourierTx.SelectedIndex <> -1 Then
             NewRec.Courier = CourierTx.Text
             ' The combo index counts only the rows with a name, as Init filled the combo. The same
@@ -389,16 +389,16 @@ Public Class IncomingView
     End Sub
 
     Private Sub ScanTx_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ScanTx.KeyDown
-        ' Key code 13 is Enter. Scans are upper-cased, so duplicates are found regardless of case.
-        If e.KeyCode = 13 And ScanTx.Text.Length > 0 Then PushScan(UCase(ScanTx.Text))
+        ' Scans are upper-cased, so duplicates are found regardless of case.
+        If e.KeyCode = Keys.Enter And ScanTx.Text.Length > 0 Then PushScan(UCase(ScanTx.Text))
     End Sub
 
 
-    Private Sub PushScan(ByVal Tx As String)
+    Private Sub PushScan(ByVal Barcode As String)
         ScanTx.Text = String.Empty
         ' Scanning a barcode a second time offers to remove it rather than adding it again.
-        If ScanListTx.Items.Contains(Tx) Then
-            ScanListTx.SelectedIndex = ScanListTx.Items.IndexOf(Tx)
+        If ScanListTx.Items.Contains(Barcode) Then
+            ScanListTx.SelectedIndex = ScanListTx.Items.IndexOf(Barcode)
             If MsgBox("The barcode has already been scanned. Remove Barcode?", MsgBoxStyle.YesNo, "Remove Item") = MsgBoxResult.Yes Then
 
                 ScanListTx.Items.RemoveAt(ScanListTx.SelectedIndex)
@@ -406,7 +406,7 @@ Public Class IncomingView
             End If
             ScanLbl.Text = "Scan Consignments (" & ScanListTx.Items.Count & ")"
         Else
-            ScanListTx.Items.Add(Tx)
+            ScanListTx.Items.Add(Barcode)
             ScanLbl.Text = "Scan Consignments (" & ScanListTx.Items.Count & ")"
             ScanTx.Focus()
         End If
