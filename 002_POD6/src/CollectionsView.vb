@@ -83,7 +83,7 @@ Public Class CollectionsView
     End Sub
 
     Private Sub LocationTx_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles LocationTx.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = Chr(Keys.Enter) Then
             If Len(LocationTx.Text) > 0 Then
                 DoneCmd_Click(Nothing, Nothing)
             End If
@@ -220,7 +220,7 @@ Public Class CollectionsView
     End Sub
 
     Private Sub ScanTx_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ScanTx.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = Chr(Keys.Enter) Then
             If Len(ScanTx.Text) > 0 Then
                 AddBarcode()
             End If
@@ -282,16 +282,16 @@ Public Class CollectionsView
         ' Saving happens before the confirmation, and both answers close this view; "Next Batch"
         ' starts a new one first. A failed save leaves the view open.
         If Not SaveTransaction() Then Exit Sub
-        Dim Str As String = MsgBox(Me.TopLevelControl, "Confirm Collections" & vbCrLf & vbCrLf & BottomTx.Text & vbCrLf & vbCrLf & LocTx.Text, "Collections", {"Next Batch", "Finish"}, My.Resources.OmniDesigner_Collect)
-        If Str = "Next Batch" Then
+        Dim Answer As String = MsgBox(Me.TopLevelControl, "Confirm Collections" & vbCrLf & vbCrLf & BottomTx.Text & vbCrLf & vbCrLf & LocTx.Text, "Collections", {"Next Batch", "Finish"}, My.Resources.OmniDesigner_Collect)
+        If Answer = "Next Batch" Then
             MainFrm.StartCollections()
-        ElseIf Str = "Finish" Then
+        ElseIf Answer = "Finish" Then
         End If
         Me.Dispose()
     End Sub
 
     Private Function SaveTransaction() As Boolean
-        Dim Collections As Core.Elements.Collections, Str As String, SLevels As String
+        Dim Collections As Core.Elements.Collections, Barcode As String, Level As String
         Collections = New Core.Elements.Collections
         Dim Item As Core.Elements.Collections.CollectionItem = Nothing
         ' New items are appended to the existing file; if loading fails, nothing is saved, so the
@@ -318,15 +318,15 @@ Public Class CollectionsView
         End If
 
         For x As Integer = 0 To ItemsScanned.Items.Count - 1
-            Str = ItemsScanned.Items.Item(x) & String.Empty
+            Barcode = ItemsScanned.Items.Item(x) & String.Empty
             ' Barcodes are joined with a trailing ";" after trimming any ";" at their ends, e.g.
             ' "A1" and "B2;" give "A1;B2;".
-            Item.Barcodes &= Str.Trim(";"c) & ";"
+            Item.Barcodes &= Barcode.Trim(";"c) & ";"
             ' Levels are appended only for barcodes that have one, so in courier mode, where every
             ' item gets a level, the two lists line up.
-            If ServiceLevels.Contains(Str) Then
-                SLevels = ServiceLevels(Str)
-                Item.ServiceLevels &= SLevels & ";"
+            If ServiceLevels.Contains(Barcode) Then
+                Level = ServiceLevels(Barcode)
+                Item.ServiceLevels &= Level & ";"
             End If
         Next
 

@@ -118,8 +118,8 @@ Public Class DeliveriesView
 
     Private Sub CompleteDelivery()
         If Not SaveTransaction() Then Exit Sub
-        Dim Str As String = MsgBox(Me.TopLevelControl, "Confirm Deliveries" & vbCrLf & vbCrLf & BottomTx.Text & vbCrLf & vbCrLf & LocTx.Text, "Deliveries", {"Next Batch", "Finish"}, My.Resources.OmniDesigner_Deliver)
-        If Str = "Next Batch" Then MainFrm.StartDelivery("", Postman)
+        Dim Answer As String = MsgBox(Me.TopLevelControl, "Confirm Deliveries" & vbCrLf & vbCrLf & BottomTx.Text & vbCrLf & vbCrLf & LocTx.Text, "Deliveries", {"Next Batch", "Finish"}, My.Resources.OmniDesigner_Deliver)
+        If Answer = "Next Batch" Then MainFrm.StartDelivery("", Postman)
         Me.Dispose()
     End Sub
 

@@ -386,11 +386,11 @@ Public Class LocationBrowser
         ' Tag always begins with the integer LocationID, so this parse relies on the tag format
         ' above.
         Dim locID As Int32 = Int32.Parse(LastSelectedTag.Split("|"c)(0))
-        For Each LOC As service.Location In Globals.Config.Locations
-            If LOC.LocationID = locID Then
+        For Each location As service.Location In Globals.Config.Locations
+            If location.LocationID = locID Then
                 ' Shows the full path of the chosen location. Done later copies this text into the
                 ' caller's Label.
-                LocTx.Text = LOC.FullPath
+                LocTx.Text = location.FullPath
                 Exit For
             End If
         Next

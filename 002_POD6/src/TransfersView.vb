@@ -74,7 +74,7 @@ Public Class TransfersView
             loc = Replace(LCase(loc), "loc", "", 1, 1)
             loc = Replace(LCase(loc), "ten", "", 1, 1)
             loc = Replace(LCase(loc), "usr", "", 1, 1)
-            Dim lID As service.Location = Nothing
+            Dim LocationItem As service.Location = Nothing
             Dim parsedInt As Integer
             Try
                 parsedInt = Int32.Parse(loc)
@@ -83,18 +83,18 @@ Public Class TransfersView
                     ' first match wins.
                     If Globals.CurrentUser.Offices.Contains(officeLocation.OfficeID) Then                 'If location is allowed in current office
                         If officeLocation.LocationID = parsedInt Then
-                            lID = officeLocation
+                            LocationItem = officeLocation
                             Exit For
                         End If
                     End If
                 Next
             Catch ex As Exception
-                ' Text that does not parse leaves lID as Nothing, so it gets the same
+                ' Text that does not parse leaves LocationItem as Nothing, so it gets the same
                 ' invalid-location message as an unknown ID.
                 parsedInt = -1
             End Try
 
-            If IsNothing(lID) Then
+            If IsNothing(LocationItem) Then
                 LocationTx.Enabled = False
                 Application.DoEvents()
                 MsgBoxControllerExtender.MsgBox(Me.TopLevelControl, _
@@ -106,7 +106,7 @@ Public Class TransfersView
                 Exit Sub
             End If
 
-            LocTx.Text = lID.LocationName
+            LocTx.Text = LocationItem.LocationName
             Page1.Visible = False
             Page2.Visible = True
             DoneCmd.Text = "Finish"
