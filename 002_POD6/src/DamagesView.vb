@@ -109,13 +109,13 @@ Public Class DamagesView
         End If
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ScanTx.KeyPress
+    Private Sub ScanTx_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ScanTx.KeyPress
         ' Enter does what Done does, and only while Done is enabled: with a barcode, and not
         ' while the camera runs.
-        If e.KeyChar = Chr(13) AndAlso DoneCmd.Enabled Then DoneCmd_Click(Nothing, Nothing)
+        If e.KeyChar = Chr(Keys.Enter) AndAlso DoneCmd.Enabled Then DoneCmd_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTx.TextChanged
+    Private Sub ScanTx_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanTx.TextChanged
         If Len(ScanTx.Text) > 0 Then
             DoneCmd.Enabled = True
         Else
@@ -145,7 +145,7 @@ Public Class DamagesView
         det.Barcode = ScanTx.Text
         If IsNothing(det.ImagesPath) Then det.ImagesPath = New ArrayList
 
-        Dim imgsreloved As Integer = 0
+        Dim PhotoCount As Integer = 0
         For Each img In MyImages
             'move images to attachments folder
             'rebase image path to just filename in attachments path
@@ -174,7 +174,7 @@ Public Class DamagesView
 
                             det.ImagesPath.Add(Path.GetFileName(img))
 
-                            imgsreloved += 1
+                            PhotoCount += 1
                         End If
 
                     Catch ex As Exception
@@ -190,7 +190,7 @@ Public Class DamagesView
         Try
 
             t.Save(Paths.Transactions & "Damages.xml")
-            Dim s As String = MsgBox(Me.TopLevelControl, "Transaction Saved" & vbCrLf & vbCrLf & ScanTx.Text & vbCrLf & vbCrLf & imgsreloved & " Photos Attached", "Damage Recorded", New String() {"Record More", "Finish"}, My.Resources.Resources.OmniDesigner_Damage)
+            Dim s As String = MsgBox(Me.TopLevelControl, "Transaction Saved" & vbCrLf & vbCrLf & ScanTx.Text & vbCrLf & vbCrLf & PhotoCount & " Photos Attached", "Damage Recorded", New String() {"Record More", "Finish"}, My.Resources.OmniDesigner_Damage)
             ' Compared against the button caption, so both must change together.
             If s = "Record More" Then
                 ' Starts a new damage record. This view is still disposed by the caller
