@@ -21,7 +21,7 @@ Namespace PDA.Drawing
         ''' bitmap the caller must dispose.
         ''' </summary>
         Public Shared Function CaptureScreen() As Bitmap
-            Dim SrcHdc As System.Drawing.Graphics
+            Dim ShotGraphics As System.Drawing.Graphics
             Dim DestHdc As IntPtr
 
             Dim Screen = PDA.Drawing.Graphics.FromWindowDC(PDA.Drawing.Graphics.WindowHandles.Desktop)
@@ -31,16 +31,16 @@ Namespace PDA.Drawing
 
 
             Dim ScreenShot As New Bitmap(Sz.Width, Sz.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
-            SrcHdc = System.Drawing.Graphics.FromImage(ScreenShot)
-            DestHdc = SrcHdc.GetHdc
+            ShotGraphics = System.Drawing.Graphics.FromImage(ScreenShot)
+            DestHdc = ShotGraphics.GetHdc
 
             BitBlt(DestHdc, 0, 0, Sz.Width, Sz.Height, WindowDc, 0, 0, SRCCOPY)
 
-            SrcHdc.ReleaseHdc(DestHdc)
+            ShotGraphics.ReleaseHdc(DestHdc)
             ' Both device contexts are released, and both Graphics disposed, before the bitmap is
             ' handed out.
             Screen.BaseGraphics.ReleaseHdc(WindowDc)
-            SrcHdc.Dispose()
+            ShotGraphics.Dispose()
             Screen.Dispose()
 
             Return ScreenShot
@@ -57,14 +57,14 @@ Namespace PDA.Drawing
             Dim WindowDc As IntPtr = Screen.GetHdc
             Dim Sz As Size = New Size(Ctl.ClientRectangle.Width, Ctl.ClientRectangle.Height)
             Dim ScreenShot As New Bitmap(Sz.Width, Sz.Height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
-            Dim SrcHdc2 As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(ScreenShot)
-            Dim DestHdc As IntPtr = SrcHdc2.GetHdc
+            Dim ShotGraphics As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(ScreenShot)
+            Dim DestHdc As IntPtr = ShotGraphics.GetHdc
 
             BitBlt(DestHdc, 0, 0, Sz.Width, Sz.Height, WindowDc, 0, 0, SRCCOPY)
 
-            SrcHdc2.ReleaseHdc(DestHdc)
+            ShotGraphics.ReleaseHdc(DestHdc)
             Screen.ReleaseHdc(WindowDc)
-            SrcHdc2.Dispose()
+            ShotGraphics.Dispose()
             Screen.Dispose()
 
             Return ScreenShot

@@ -136,9 +136,9 @@ Namespace PDA.Drawing
         ''' resource returns without caching anything.
         ''' </summary>
         Public Shared Sub LoadPng(ByVal ResourceName As String, Optional ByVal NamespaceStr$ = "", Optional ByVal Reload As Boolean = False)
-            If HdcCache.Contains(ResourceName) Then
+            If ImageCache.Contains(ResourceName) Then
                 If Reload Then
-                    HdcCache.Remove(ResourceName)
+                    ImageCache.Remove(ResourceName)
                 Else
                     Exit Sub
                 End If
@@ -163,7 +163,7 @@ Namespace PDA.Drawing
                     BufferDisposalFlag.BufferDisposalFlagNone, dImg)
 
 
-                HdcCache.Add(ResourceName, dImg)
+                ImageCache.Add(ResourceName, dImg)
             Catch ex As Exception
                 ' Shared: once set, every later DrawPNG reads cache entries as Bitmap.
                 GDICompatability = True
@@ -174,7 +174,7 @@ GDIMETHOD:
             ' The imaging attempt may have read the stream to its end.
             Stream.Position = 0
             Dim Bitmap As New Bitmap(Stream)
-            HdcCache.Add(ResourceName, Bitmap)
+            ImageCache.Add(ResourceName, Bitmap)
 
         End Sub
         Public Shared Function GetEmbeddedResource(ByVal FullResourceName As String) As System.IO.Stream
@@ -197,22 +197,22 @@ GDIMETHOD:
         Public Sub DrawPNG(ByVal ResourceName As String, ByVal Dest As Rectangle)
             On Error GoTo NOPE
             If Not GDICompatability Then
-                Dim Bitmap As IImage = HdcCache(ResourceName)
+                Dim ResourceImage As IImage = ImageCache(ResourceName)
                 Dim Hdc As IntPtr = Gfx.GetHdc()
 
                 On Error Resume Next
                 ' The device context must be released on every exit path.
-                If IsNothing(Bitmap) Then Gfx.ReleaseHdc(Hdc) : Exit Sub
+                If IsNothing(ResourceImage) Then Gfx.ReleaseHdc(Hdc) : Exit Sub
                 ' Draw takes left, top, right, bottom, hence right and bottom in the width and
                 ' height slots: Dest 10,20,30,40 is passed as 10,20,40,60.
-                Bitmap.Draw(Hdc, New Rectangle(Dest.X, Dest.Y, Dest.X + Dest.Width, Dest.Y + Dest.Height), IntPtr.Zero)
+                ResourceImage.Draw(Hdc, New Rectangle(Dest.X, Dest.Y, Dest.X + Dest.Width, Dest.Y + Dest.Height), IntPtr.Zero)
                 Gfx.ReleaseHdc(Hdc)
             Else
-                Dim Bitmap As Bitmap = HdcCache(ResourceName)
+                Dim ResourceImage As Bitmap = ImageCache(ResourceName)
                 Dim img As New System.Drawing.Imaging.ImageAttributes
                 ' The top-left pixel's colour is drawn as transparent.
-                img.SetColorKey(Bitmap.GetPixel(0, 0), Bitmap.GetPixel(0, 0))
-                Gfx.DrawImage(Bitmap, New Rectangle(Dest.X, Dest.Y, Dest.Width, Dest.Height), 0, 0, Bitmap.Width, Bitmap.Height, GraphicsUnit.Pixel, img)
+                img.SetColorKey(ResourceImage.GetPixel(0, 0), ResourceImage.GetPixel(0, 0))
+                Gfx.DrawImage(ResourceImage, New Rectangle(Dest.X, Dest.Y, Dest.Width, Dest.Height), 0, 0, ResourceImage.Width, ResourceImage.Height, GraphicsUnit.Pixel, img)
             End If
 
 NOPE:
@@ -256,10 +256,10 @@ NOPE:
         Public Shared Sub DrawPNG(ByVal FileName As String, ByVal Hdc As IntPtr, ByVal X As Integer, ByVal Y As Integer, ByVal W As Integer, ByVal H As Integer, ByVal ClearColor As Color)
             Try
 
-                Dim bTest As IImage = Nothing
-                IImaging.ImagingFactory.GetImaging.CreateImageFromFile(FileName, bTest)
+                Dim FileImage As IImage = Nothing
+                IImaging.ImagingFactory.GetImaging.CreateImageFromFile(FileName, FileImage)
 
-                bTest.Draw(Hdc, New Rectangle(X, Y, X + W, Y + H), IntPtr.Zero)
+                FileImage.Draw(Hdc, New Rectangle(X, Y, X + W, Y + H), IntPtr.Zero)
             Catch ex As Exception
                 ' Nothing
 
@@ -271,15 +271,15 @@ NOPE:
             Dim Hdc As IntPtr
             Try
                 Gfx = FromImage(Dest, ClearColor)
-                Dim bTest As IImage = Nothing
+                Dim FileImage As IImage = Nothing
                 If Not ClearColor = Color.Transparent Then Gfx.Clear(ClearColor)
                 ' The image is made before the device context is taken, so a failure leaves the
                 ' Graphics free to be disposed.
-                IImaging.ImagingFactory.GetImaging.CreateImageFromFile(FileName, bTest)
+                IImaging.ImagingFactory.GetImaging.CreateImageFromFile(FileName, FileImage)
 
                 Hdc = Gfx.BaseGraphics.GetHdc
 
-                bTest.Draw(Hdc, New Rectangle(X, Y, X + W, Y + H), IntPtr.Zero)
+                FileImage.Draw(Hdc, New Rectangle(X, Y, X + W, Y + H), IntPtr.Zero)
                 ' The device context is released before the wrapper disposes the Graphics it came
                 ' from.
                 Gfx.BaseGraphics.ReleaseHdc(Hdc)

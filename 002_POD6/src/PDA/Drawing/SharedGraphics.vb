@@ -6,7 +6,7 @@ Module SharedGraphics
 
 #Region "Properties"
 
-    Public HdcCache As New System.Collections.Specialized.ListDictionary
+    Public ImageCache As New System.Collections.Specialized.ListDictionary
     Public GDICompatability As Boolean = False
 
 #End Region
