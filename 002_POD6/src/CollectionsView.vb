@@ -384,7 +384,7 @@ Public Class CollectionsView
         selectedCourier = Item.Text
         ' This cast assumes the list sits three parents deep inside an InputController; a change
         ' to the InputBox layout breaks it.
-        DirectCast(Sender.Parent.Parent.Parent, InputController).hasResult = "OK"
+        DirectCast(Sender.Parent.Parent.Parent, InputController).Result = "OK"
     End Sub
 
     Private selectedServiceLevel As String
@@ -422,7 +422,7 @@ Public Class CollectionsView
     Private Sub ServiceLevel_ItemSelected(ByVal Sender As GDIListBox, ByVal Item As GDIListBox.ItemGridItem)
         selectedServiceLevel = Item.Text
         ' Same three-level parent assumption as Courier_ItemSelected.
-        DirectCast(Sender.Parent.Parent.Parent, InputController).hasResult = "OK"
+        DirectCast(Sender.Parent.Parent.Parent, InputController).Result = "OK"
     End Sub
 
 End Class

@@ -1,6 +1,6 @@
 Public Class InputController
 
-    Public hasResult As String = String.Empty
+    Public Result As String = String.Empty
     Private myDefaultButton As String = String.Empty
     Public Function ShowDialog(ByRef InputControl As Control, ByVal Body As String, ByVal Title As String, _
     Optional ByVal Buttons() As String = Nothing, _
@@ -12,13 +12,13 @@ Public Class InputController
 
         BodyTx.Text = Body
         TitleTx.Text = Title
-        hasResult = String.Empty
+        Result = String.Empty
 
         If Not IsNothing(SetIcon) Then IconBox.Image = SetIcon
 
         Dim mButtons As New List(Of String)
         If IsNothing(Buttons) Then mButtons.Add("OK") Else mButtons.AddRange(Buttons)
-        Dim mTmp As GDIButton
+        Dim Btn As GDIButton
 
         AddHandler InputControl.KeyPress, AddressOf Control_KeyPress
 
@@ -27,10 +27,10 @@ Public Class InputController
         InputBase.Controls.Add(InputControl)
 
         For i = 0 To mButtons.Count - 1
-            mTmp = New GDIButton
-            mTmp.Text = mButtons(i)
-            Footer.Controls.Add(mTmp)
-            AddHandler mTmp.Click, AddressOf Btn_Click
+            Btn = New GDIButton
+            Btn.Text = mButtons(i)
+            Footer.Controls.Add(Btn)
+            AddHandler Btn.Click, AddressOf Btn_Click
         Next
 
         Me.Show()
@@ -39,9 +39,9 @@ Public Class InputController
         ' Called directly because the buttons are added after the control is laid out.
         InputController_Resize(Nothing, Nothing)
         InputControl.Focus()
-        ' Pumps messages until a button click or Enter sets hasResult, so the call blocks like a
+        ' Pumps messages until a button click or Enter sets Result, so the call blocks like a
         ' modal dialog. A dialog disposed with its window ends the wait with no answer.
-        Do While Len(hasResult) <= 0 AndAlso Not IsDisposed
+        Do While Len(Result) <= 0 AndAlso Not IsDisposed
             Application.DoEvents()
             Threading.Thread.Sleep(1)
         Loop
@@ -49,7 +49,7 @@ Public Class InputController
         RemoveHandler InputControl.KeyPress, AddressOf Control_KeyPress
 
         ' Only the text before the first "$" is returned, so a caption "Yes$1" yields "Yes".
-        Return hasResult.Split("$"c)(0)
+        Return Result.Split("$"c)(0)
 
     End Function
 
@@ -61,12 +61,12 @@ Public Class InputController
     End Sub
     Private Sub Btn_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim mBtn As GDIButton = CType(sender, GDIButton)
-        hasResult = mBtn.Text
+        Result = mBtn.Text
     End Sub
     Private Sub Control_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         If e.KeyChar = Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             ' Enter returns the default caption even when no button carries it.
-            hasResult = myDefaultButton
+            Result = myDefaultButton
         End If
     End Sub
     Private Sub InputController_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize

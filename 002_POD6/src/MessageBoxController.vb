@@ -1,13 +1,13 @@
 Public Class MessageBoxController
 
-    Private hasResult As String = String.Empty
+    Private Result As String = String.Empty
 
     Public Function ShowDialog(ByVal Body As String, ByVal Title As String, _
                                Optional ByVal Buttons() As String = Nothing, _
                                Optional ByVal SetIcon As Image = Nothing) As String
         Me.BodyTx.Text = Body
         Me.TitleTx.Text = Title
-        hasResult = String.Empty
+        Result = String.Empty
         If Not IsNothing(SetIcon) Then
             Me.IconBox.Image = SetIcon
         End If
@@ -35,14 +35,14 @@ Public Class MessageBoxController
 
         ' Pumping messages here lets button clicks run while this call blocks; Sleep(1) keeps the
         ' wait from spinning the CPU. A box disposed with its window ends the wait with no answer.
-        While Len(hasResult) <= 0 AndAlso Not IsDisposed
+        While Len(Result) <= 0 AndAlso Not IsDisposed
             Application.DoEvents()
             Threading.Thread.Sleep(1)
         End While
 
         ' Only the text before the first "$" is returned, so a caption such as "Save$2" returns
         ' "Save".
-        Return hasResult.Split("$"c)(0)
+        Return Result.Split("$"c)(0)
     End Function
 
     Private Sub Footer_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Footer.Paint
@@ -54,8 +54,8 @@ Public Class MessageBoxController
 
     Private Sub Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim Btn As GDIButton = CType(sender, GDIButton)
-        ' A button with empty text leaves hasResult empty, so it cannot end the wait.
-        hasResult = Btn.Text
+        ' A button with empty text leaves Result empty, so it cannot end the wait.
+        Result = Btn.Text
     End Sub
 
     Private Sub MessageBoxController_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
