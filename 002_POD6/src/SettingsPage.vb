@@ -13,12 +13,12 @@ Public Class SettingsPage
 
     End Sub
 
-    Private Sub CancelCmd_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelCmd.Click
+    Private Sub CancelCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelCmd.Click
 
         Me.Dispose()
     End Sub
 
-    Private Sub DoneCmd_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoneCmd.Click
+    Private Sub DoneCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DoneCmd.Click
 
         Globals.CustomerID = CustomerID.Text
         Config.proxyPort = ProxyPort.Text

@@ -180,7 +180,7 @@ Public Class SignatureController
         End If
         ' The stamp is anchored 10 pixels in from the bottom-right corner. SubText sits 10 pixels
         ' in from the top-left.
-        Call SigG.DrawString(Stamp, TextFont, New SolidBrush(Color.DimGray), CSng(PB.ClientRectangle.Width - TextSize.Width - 10), CSng(PB.ClientRectangle.Height - TextSize.Height - 10))
+        Call SigG.DrawString(Stamp, TextFont, New SolidBrush(Color.DimGray), PB.ClientRectangle.Width - TextSize.Width - 10, PB.ClientRectangle.Height - TextSize.Height - 10)
         ' Width and height minus 2 keep the 2-pixel border inside the image.
         Call SigG.DrawRectangle(New Pen(Color.DimGray, 2), 0, 0, CurrentDisplayedImage.Width - 2, CurrentDisplayedImage.Height - 2)
         SigG.Dispose()

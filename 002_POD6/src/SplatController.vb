@@ -114,7 +114,6 @@ Public Class SplatController
 
             g.DrawEllipse(NPen, Location.X, Location.Y, Location.Width, Location.Height)
             If AttachmentCount > 0 Then
-                Dim AttachmentTextLength As SizeF = g.MeasureString(AttachmentCount.ToString, AttachmentFont)
                 g.DrawString(AttachmentCount.ToString, Me.Font, New SolidBrush(NPen.Color), Location.X + 23, Location.Y + 14)
 
             End If
@@ -262,9 +261,9 @@ Public Class SplatController
         Me.PB.Left = (Me.PBContainer.ClientRectangle.Width - Pad * 2) / 2 - Me.PB.Width / 2 + Pad
         ' Clear and Done split the width left after 30 px of spacers. With a width of 290, each is
         ' 130 px.
-        Dim Bweighth As Integer = CInt((Me.ClientRectangle.Width - 30) / 2)
-        Me.ClearCmd.Width = Bweighth
-        Me.DoneCmd.Width = Bweighth
+        Dim BWidth As Integer = CInt((Me.ClientRectangle.Width - 30) / 2)
+        Me.ClearCmd.Width = BWidth
+        Me.DoneCmd.Width = BWidth
 
     End Sub
     Private Sub ClearCmd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearCmd.Click
