@@ -221,7 +221,7 @@ Public Class Device
     End Function
 
     ''' <summary>
-    ''' Waits for the view of that type at the front of the main form, and for its field Name.
+    ''' Waits for the view of that type at the front of the main form, and for the program to settle.
     ''' </summary>
     Public Shared Function View(ByVal TypeName As String) As Control
         Dim Found As Control = WaitFor(Function() Find(TypeName))
@@ -282,7 +282,7 @@ Public Class Device
                  Target.Text = Text
                  Dim Box As Control = If(TypeOf Target Is System.Windows.Forms.TextBox, Target, Target.Controls.OfType(Of System.Windows.Forms.TextBox).First())
                  Raise(Box, "OnKeyDown", New KeyEventArgs(Keys.Enter))
-                 Raise(Box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+                 Raise(Box, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Enter)))
              End Sub)
     End Sub
 
@@ -488,7 +488,7 @@ Public Class Device
     End Sub
 
     ''' <summary>
-    ''' The same for the program's input box: the text goes into its field first.
+    ''' Answers the program's input box as Answer does its message box: the text goes into its field first.
     ''' </summary>
     Public Shared Sub AnswerInput(ByVal Text As String, Optional ByVal Caption As String = "OK")
         Dim Box As Control = WaitFor(Function() Find("InputController"))
