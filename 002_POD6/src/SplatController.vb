@@ -93,7 +93,6 @@ Public Class SplatController
     Dim CurrentDisplayImageClone As Bitmap
     Dim LastNoteLocation As Rectangle
     Dim MarkerSize As Integer = 60
-    Dim AttachmentFont As New Font("Arial", 30, FontStyle.Bold)
 
     Private Sub DrawNotesMarker(ByVal Img As Bitmap, ByVal Location As Rectangle, ByVal PenColor As Color, Optional ByVal DrawBaseImg As Boolean = True, Optional ByVal hasTarget As Boolean = False, Optional AttachmentCount As Integer = 0)
 
